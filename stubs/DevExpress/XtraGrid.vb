@@ -1,0 +1,283 @@
+' Stand-in for the DevExpress grid (XtraGrid), which cannot be had here: the grid control shows its
+' DataSource in a WinForms DataGridView through the columns of its view.
+Imports System.ComponentModel
+Imports DevExpress.XtraEditors.Repository
+Imports DevExpress.XtraGrid.Columns
+Imports DevExpress.XtraGrid.Views.Base
+Imports DevExpress.XtraGrid.Views.Grid
+
+Namespace DevExpress.XtraGrid.Views.Base
+
+    Public Class FocusedRowChangedEventArgs
+        Inherits EventArgs
+        Public ReadOnly Property PrevFocusedRowHandle As Integer
+        Public ReadOnly Property FocusedRowHandle As Integer
+        Public Sub New(ByVal prev As Integer, ByVal focused As Integer)
+            PrevFocusedRowHandle = prev
+            FocusedRowHandle = focused
+        End Sub
+    End Class
+
+    Public Class RowAllowEventArgs
+        Inherits EventArgs
+        Public ReadOnly Property RowHandle As Integer
+        Public Property Allow As Boolean = True
+        Public Sub New(ByVal rowHandle As Integer)
+            Me.RowHandle = rowHandle
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace DevExpress.XtraGrid.Columns
+
+    Public Class OptionsColumn
+        Public Property AllowEdit As Boolean = True
+    End Class
+
+    Public Class FormatInfo
+        Public Property FormatString As String = ""
+    End Class
+
+    ''' <summary>A column of the view: the field it shows, its caption, format and editor.</summary>
+    Public Class GridColumn
+        Inherits Component
+
+        Public Property Name As String = ""
+        Public Property FieldName As String = ""
+        Public Property Caption As String = ""
+        Public Property Width As Integer = 75
+        ''' <summary>The view the column is shown in, once the grid has built its columns.</summary>
+        Public Property View As GridView
+        Private _visible As Boolean = True
+
+        Public Property Visible As Boolean
+            Get
+                Return _visible
+            End Get
+            Set(ByVal value As Boolean)
+                _visible = value
+                If View IsNot Nothing Then View.RefreshColumns()
+            End Set
+        End Property
+        Public Property VisibleIndex As Integer = -1
+        Public Property ColumnEdit As RepositoryItem
+        Public ReadOnly Property OptionsColumn As New OptionsColumn
+        Public ReadOnly Property DisplayFormat As New FormatInfo
+    End Class
+
+End Namespace
+
+Namespace DevExpress.XtraGrid.Views.Grid
+
+    ''' <summary>The rows and columns of a grid control: builds its columns, keeps the focused row and
+    ''' raises FocusedRowChanged, and BeforeLeaveRow (cancellable) before the focus leaves a row.</summary>
+    Public Class GridView
+        Inherits Component
+
+        Public Event FocusedRowChanged(ByVal sender As Object, ByVal e As FocusedRowChangedEventArgs)
+        Public Event BeforeLeaveRow(ByVal sender As Object, ByVal e As RowAllowEventArgs)
+
+        Public ReadOnly Property Columns As New List(Of GridColumn)
+        Private _grid As GridControl
+        Private _focused As Integer = -1
+        Private _enabled As Boolean = True
+        Private _built As Boolean
+
+        Public Property GridControl As GridControl
+            Get
+                Return _grid
+            End Get
+            Set(ByVal value As GridControl)
+                _grid = value
+                AddHandler value.Table.CurrentCellChanged, AddressOf CurrentCellChanged
+                AddHandler value.Table.RowValidating, AddressOf RowValidating
+                AddHandler value.Table.DataBindingComplete, Sub() CurrentCellChanged(Nothing, EventArgs.Empty)
+            End Set
+        End Property
+
+        ''' <summary>The DataGridView that shows the rows.</summary>
+        Protected ReadOnly Property Table As DataGridView
+            Get
+                Return _grid.Table
+            End Get
+        End Property
+
+        Public Property Enabled As Boolean
+            Get
+                Return _enabled
+            End Get
+            Set(ByVal value As Boolean)
+                _enabled = value
+                If _grid IsNot Nothing Then Table.ReadOnly = Not value
+            End Set
+        End Property
+
+        Public ReadOnly Property RowCount As Integer
+            Get
+                Return If(_grid Is Nothing, 0, Table.Rows.Count)
+            End Get
+        End Property
+
+        Public Property FocusedRowHandle As Integer
+            Get
+                Return If(_grid Is Nothing OrElse Table.CurrentCell Is Nothing, -1, Table.CurrentCell.RowIndex)
+            End Get
+            Set(ByVal value As Integer)
+                SelectRow(value)
+            End Set
+        End Property
+
+        Public Sub SelectRow(ByVal rowHandle As Integer)
+            If _grid Is Nothing OrElse rowHandle < 0 OrElse rowHandle >= Table.Rows.Count Then Return
+            Dim col As DataGridViewColumn = Table.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
+            If col Is Nothing Then Return
+            Table.CurrentCell = Table.Rows(rowHandle).Cells(col.Index)
+            Table.Rows(rowHandle).Selected = True
+        End Sub
+
+        Public Function GetDataRow(ByVal rowHandle As Integer) As DataRow
+            If _grid Is Nothing OrElse rowHandle < 0 OrElse rowHandle >= Table.Rows.Count Then Return Nothing
+            Dim drv As DataRowView = TryCast(Table.Rows(rowHandle).DataBoundItem, DataRowView)
+            Return If(drv Is Nothing, Nothing, drv.Row)
+        End Function
+
+        Public Function GetFocusedDataRow() As DataRow
+            Return GetDataRow(FocusedRowHandle)
+        End Function
+
+        ''' <summary>Whether the focused row has an edit not yet written to its data row.</summary>
+        Public ReadOnly Property IsFocusedRowDirty As Boolean
+            Get
+                Return _grid IsNot Nothing AndAlso Table.IsCurrentRowDirty
+            End Get
+        End Property
+
+        ''' <summary>Ends the edit of the focused cell and row, writing it to the data row.</summary>
+        Public Sub CloseEditor()
+            If _grid Is Nothing Then Return
+            If Table.IsCurrentCellDirty Then Table.CommitEdit(DataGridViewDataErrorContexts.Commit)
+            Table.EndEdit()
+            Dim drv As DataRowView = If(Table.CurrentRow Is Nothing, Nothing, TryCast(Table.CurrentRow.DataBoundItem, DataRowView))
+            If drv IsNot Nothing Then drv.EndEdit()
+        End Sub
+
+        ''' <summary>(Re)creates the grid's columns from Columns, in VisibleIndex order.</summary>
+        Public Sub PopulateColumns()
+            If _grid Is Nothing Then Return
+            Table.Columns.Clear()
+            Dim ordered As New List(Of GridColumn)(Columns)
+            ordered.Sort(Function(a, b) If(a.VisibleIndex < 0, Integer.MaxValue, a.VisibleIndex).CompareTo(If(b.VisibleIndex < 0, Integer.MaxValue, b.VisibleIndex)))
+            For Each gc As GridColumn In ordered
+                gc.View = Me
+                Table.Columns.Add(CreateColumn(gc))
+            Next
+            _built = True
+        End Sub
+
+        Private Function CreateColumn(ByVal gc As GridColumn) As DataGridViewColumn
+            Dim c As DataGridViewColumn
+            If TypeOf gc.ColumnEdit Is RepositoryItemCheckEdit Then
+                Dim ce As RepositoryItemCheckEdit = CType(gc.ColumnEdit, RepositoryItemCheckEdit)
+                c = New DataGridViewCheckBoxColumn With {.TrueValue = ce.ValueChecked, .FalseValue = ce.ValueUnchecked}
+            ElseIf TypeOf gc.ColumnEdit Is RepositoryItemLookUpEdit Then
+                Dim le As RepositoryItemLookUpEdit = CType(gc.ColumnEdit, RepositoryItemLookUpEdit)
+                c = New DataGridViewComboBoxColumn With {.DataSource = le.DataSource, .DisplayMember = le.DisplayMember,
+                    .ValueMember = le.ValueMember, .DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing}
+            Else
+                c = New DataGridViewTextBoxColumn
+            End If
+            c.Name = gc.Name
+            c.DataPropertyName = gc.FieldName
+            c.HeaderText = gc.Caption
+            c.Width = gc.Width
+            c.DefaultCellStyle.Format = gc.DisplayFormat.FormatString
+            c.Tag = gc
+            Return c
+        End Function
+
+        ''' <summary>Shows, hides and locks each grid column as its GridColumn says.</summary>
+        Public Sub RefreshColumns()
+            If _grid Is Nothing Then Return
+            If Not _built Then PopulateColumns()
+            Dim dt As DataTable = TryCast(Table.DataSource, DataTable)
+            Dim bs As BindingSource = TryCast(Table.DataSource, BindingSource)
+            If bs IsNot Nothing Then dt = TryCast(bs.DataSource, DataTable)
+            For Each c As DataGridViewColumn In Table.Columns
+                Dim gc As GridColumn = CType(c.Tag, GridColumn)
+                Dim bReadOnlyField As Boolean = dt IsNot Nothing AndAlso dt.Columns.Contains(gc.FieldName) AndAlso dt.Columns(gc.FieldName).ReadOnly
+                c.HeaderText = gc.Caption
+                c.Visible = gc.Visible
+                c.ReadOnly = bReadOnlyField OrElse Not gc.OptionsColumn.AllowEdit
+            Next
+        End Sub
+
+        Private Sub CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs)
+            Dim now As Integer = FocusedRowHandle
+            If now = _focused Then Return
+            Dim prev As Integer = _focused
+            _focused = now
+            RaiseEvent FocusedRowChanged(Me, New FocusedRowChangedEventArgs(prev, now))
+        End Sub
+
+        Private Sub RowValidating(ByVal sender As Object, ByVal e As DataGridViewCellCancelEventArgs)
+            Dim ra As New RowAllowEventArgs(e.RowIndex)
+            RaiseEvent BeforeLeaveRow(Me, ra)
+            e.Cancel = Not ra.Allow
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace DevExpress.XtraGrid
+
+    ''' <summary>The grid control: a DataGridView that shows DataSource through MainView's columns and
+    ''' raises MouseDoubleClick on a double click of a row.</summary>
+    Public Class GridControl
+        Inherits UserControl
+        Implements ISupportInitialize
+
+        Friend ReadOnly Table As New DataGridView With {.Dock = DockStyle.Fill, .AutoGenerateColumns = False,
+            .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, .RowHeadersWidth = 24,
+            .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False,
+            .EditMode = DataGridViewEditMode.EditOnEnter}
+        Private _view As GridView
+
+        Public Sub New()
+            Controls.Add(Table)
+            AddHandler Table.CellMouseDoubleClick, Sub(s, e) OnMouseDoubleClick(New MouseEventArgs(e.Button, 2, e.X, e.Y, 0))
+            AddHandler Table.CurrentCellDirtyStateChanged, Sub()
+                                                               If TypeOf Table.CurrentCell Is DataGridViewCheckBoxCell Then Table.CommitEdit(DataGridViewDataErrorContexts.Commit)
+                                                           End Sub
+            AddHandler Table.DataError, Sub(s, e) e.ThrowException = False
+        End Sub
+
+        Public Property MainView As GridView
+            Get
+                Return _view
+            End Get
+            Set(ByVal value As GridView)
+                _view = value
+                value.GridControl = Me
+            End Set
+        End Property
+
+        Public Property DataSource As Object
+            Get
+                Return Table.DataSource
+            End Get
+            Set(ByVal value As Object)
+                If _view IsNot Nothing Then _view.RefreshColumns()
+                Table.DataSource = value
+                If _view IsNot Nothing Then _view.RefreshColumns()
+            End Set
+        End Property
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+End Namespace

@@ -1,0 +1,46 @@
+' Stand-in for the DevExpress tab control (XtraTab), which cannot be had here: a WinForms TabControl.
+Imports System.ComponentModel
+Imports DevExpress.Utils
+
+Namespace DevExpress.XtraTab
+
+    Public Class XtraTabControl
+        Inherits TabControl
+        Implements ISupportInitialize
+
+        Public Property SelectedTabPage As XtraTabPage
+            Get
+                Return TryCast(SelectedTab, XtraTabPage)
+            End Get
+            Set(ByVal value As XtraTabPage)
+                SelectedTab = value
+            End Set
+        End Property
+
+        Public Property SelectedTabPageIndex As Integer
+            Get
+                Return SelectedIndex
+            End Get
+            Set(ByVal value As Integer)
+                SelectedIndex = value
+            End Set
+        End Property
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    Public Class PageAppearance
+        Public ReadOnly Property Header As New AppearanceObject
+    End Class
+
+    Public Class XtraTabPage
+        Inherits TabPage
+
+        Public ReadOnly Property Appearance As New PageAppearance
+    End Class
+
+End Namespace
