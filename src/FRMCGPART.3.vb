@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Partial Public Class FRMCGPART
     Inherits FRM__CHIL
 
-    Public Overrides Sub GestisciEventiEntity(ByVal sender As Object, ByRef e As SOLNONEXEventArgs)
+    Public Overrides Sub GestisciEventiEntity(ByVal sender As Object, ByRef e As NTSEventArgs)
         Dim strMessErr As String
         ' Events not raised for this form stop here, before the base handler runs.
         If Not IsMyThrowRemoteEvent() Then
@@ -130,81 +130,81 @@ Partial Public Class FRMCGPART
             ' Glyph errors are swallowed so that a missing image file does not stop the rest of
             ' the control setup.
             Try
-                CType(Me.tlbStampa, SOLNONEXBarButtonItem).GlyphPath = oApp.ChildImageDir & "\print.gif"
-                CType(Me.tlbStampaVideo, SOLNONEXBarButtonItem).GlyphPath = oApp.ChildImageDir & "\prnscreen.gif"
-                CType(Me.tlbStampaGriglia, SOLNONEXBarButtonItem).GlyphPath = oApp.ChildImageDir & "\prngrid.gif"
-                CType(Me.tlbZoom, SOLNONEXBarButtonItem).GlyphPath = oApp.ChildImageDir & "\zoom.gif"
-                CType(Me.tlbStrumenti, SOLNONEXBarSubItem).GlyphPath = oApp.ChildImageDir & "\options.gif"
-                CType(Me.tlbGuida, SOLNONEXBarButtonItem).GlyphPath = oApp.ChildImageDir & "\help.gif"
-                CType(Me.tlbEsci, SOLNONEXBarButtonItem).GlyphPath = oApp.ChildImageDir & "\exit.gif"
+                CType(Me.tlbStampa, NTSBarButtonItem).GlyphPath = oApp.ChildImageDir & "\print.gif"
+                CType(Me.tlbStampaVideo, NTSBarButtonItem).GlyphPath = oApp.ChildImageDir & "\prnscreen.gif"
+                CType(Me.tlbStampaGriglia, NTSBarButtonItem).GlyphPath = oApp.ChildImageDir & "\prngrid.gif"
+                CType(Me.tlbZoom, NTSBarButtonItem).GlyphPath = oApp.ChildImageDir & "\zoom.gif"
+                CType(Me.tlbStrumenti, NTSBarSubItem).GlyphPath = oApp.ChildImageDir & "\options.gif"
+                CType(Me.tlbGuida, NTSBarButtonItem).GlyphPath = oApp.ChildImageDir & "\help.gif"
+                CType(Me.tlbEsci, NTSBarButtonItem).GlyphPath = oApp.ChildImageDir & "\exit.gif"
             Catch ex As Exception
             End Try
-            CType(Me.tlbMain, SOLNONEXBar).SOLNONEXSetToolTip()
+            CType(Me.tlbMain, NTSBar).NTSSetToolTip()
 
-            CType(Me.edDescr, SOLNONEXTextBoxStr).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022708733591, "Descrizione"), 0, True)
+            CType(Me.edDescr, NTSTextBoxStr).NTSSetParam(oMenu, oApp.Tr(Me, 128230022708733591, "Descrizione"), 0, True)
             ' Defaults to "0". It is only filled from call parameters when the year code is "A".
-            CType(Me.edEsaltro, SOLNONEXTextBoxNum).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022708889764, "Altro esercizio"), "0")
-            CType(Me.edContoda, SOLNONEXTextBoxNum).SOLNONEXSetParamTabe(oMenu, oApp.Tr(Me, 128230022709045937, "Da conto"), 3)
-            CType(Me.edContoa, SOLNONEXTextBoxNum).SOLNONEXSetParamTabe(oMenu, oApp.Tr(Me, 128230022709202110, "A conto"), 3)
-            CType(Me.edDatregini, SOLNONEXTextBoxData).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022709358283, "Dal giorno"), True)
-            CType(Me.edDatregfin, SOLNONEXTextBoxData).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022709514456, "Al giorno"), True)
-            CType(Me.optDittesel, SOLNONEXRadioButton).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022709670629, "Seleziona ditte"), "S")
-            CType(Me.optDittacorrente, SOLNONEXRadioButton).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022709826802, "Ditta corrente"), "N")
-            CType(Me.ckSaldo, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022709982975, "Calcola saldi progressivi"), "S", "N")
-            CType(Me.ckConsesprecNoDop, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022710139148, "Considera eserc. precedente per le ditte in NON doppio esercizio"), "S", "N")
-            CType(Me.ckConsesprec, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022710295321, "Considera eserc. precedente per le ditte in doppio esercizio"), "S", "N")
-            CType(Me.ckVisFullReg, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130453046350865363, "Visualizza registrazione completa"), "S", "N")
-            CType(Me.edDataelab, SOLNONEXTextBoxData).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022710451494, "Data elaborazione"), False)
-            CType(Me.ckStampadataelab, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022710607667, "Stampa data elaborazione"), "S", "N")
-            CType(Me.ckStampaDate, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022710763840, "Stampa data di compentenza"), "S", "N")
-            CType(Me.ckDescrizioneContropartite, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022710920013, "Stampa descrizione contropartite"), "S", "N")
-            CType(Me.ckUlterioreDescrizione, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022711076186, "Stampa ulteriore descrizione"), "S", "N")
+            CType(Me.edEsaltro, NTSTextBoxNum).NTSSetParam(oMenu, oApp.Tr(Me, 128230022708889764, "Altro esercizio"), "0")
+            CType(Me.edContoda, NTSTextBoxNum).NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022709045937, "Da conto"), 3)
+            CType(Me.edContoa, NTSTextBoxNum).NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022709202110, "A conto"), 3)
+            CType(Me.edDatregini, NTSTextBoxData).NTSSetParam(oMenu, oApp.Tr(Me, 128230022709358283, "Dal giorno"), True)
+            CType(Me.edDatregfin, NTSTextBoxData).NTSSetParam(oMenu, oApp.Tr(Me, 128230022709514456, "Al giorno"), True)
+            CType(Me.optDittesel, NTSRadioButton).NTSSetParam(oMenu, oApp.Tr(Me, 128230022709670629, "Seleziona ditte"), "S")
+            CType(Me.optDittacorrente, NTSRadioButton).NTSSetParam(oMenu, oApp.Tr(Me, 128230022709826802, "Ditta corrente"), "N")
+            CType(Me.ckSaldo, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022709982975, "Calcola saldi progressivi"), "S", "N")
+            CType(Me.ckConsesprecNoDop, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022710139148, "Considera eserc. precedente per le ditte in NON doppio esercizio"), "S", "N")
+            CType(Me.ckConsesprec, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022710295321, "Considera eserc. precedente per le ditte in doppio esercizio"), "S", "N")
+            CType(Me.ckVisFullReg, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 130453046350865363, "Visualizza registrazione completa"), "S", "N")
+            CType(Me.edDataelab, NTSTextBoxData).NTSSetParam(oMenu, oApp.Tr(Me, 128230022710451494, "Data elaborazione"), False)
+            CType(Me.ckStampadataelab, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022710607667, "Stampa data elaborazione"), "S", "N")
+            CType(Me.ckStampaDate, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022710763840, "Stampa data di compentenza"), "S", "N")
+            CType(Me.ckDescrizioneContropartite, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022710920013, "Stampa descrizione contropartite"), "S", "N")
+            CType(Me.ckUlterioreDescrizione, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022711076186, "Stampa ulteriore descrizione"), "S", "N")
 
-            CType(Me.ckOmettiSaldiaZero, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022711232359, "Ometti conti con saldi uguali a zero"), "S", "N")
-            CType(Me.ckSoloMovValuta, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022711388532, "Considera solo i movimenti nella valuta indicata"), "S", "N")
-            CType(Me.ckAncheValGem, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022711544705, "Considera solo conti con valuta zero e valuta gemella"), "S", "N")
-            CType(Me.ckEscludiMovimentiNoLG, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022711700878, "Escludi movimenti no L.G."), "S", "N")
+            CType(Me.ckOmettiSaldiaZero, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022711232359, "Ometti conti con saldi uguali a zero"), "S", "N")
+            CType(Me.ckSoloMovValuta, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022711388532, "Considera solo i movimenti nella valuta indicata"), "S", "N")
+            CType(Me.ckAncheValGem, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022711544705, "Considera solo conti con valuta zero e valuta gemella"), "S", "N")
+            CType(Me.ckEscludiMovimentiNoLG, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022711700878, "Escludi movimenti no L.G."), "S", "N")
 
-            CType(Me.edAnagena, SOLNONEXTextBoxNum).SOLNONEXSetParamTabe(oMenu, oApp.Tr(Me, 128230022711857051, "Da anagraf. generale"), 7)
-            CType(Me.edAnagenda, SOLNONEXTextBoxNum).SOLNONEXSetParamTabe(oMenu, oApp.Tr(Me, 128230022712013224, "A anagraf. generale"), 7)
+            CType(Me.edAnagena, NTSTextBoxNum).NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022711857051, "Da anagraf. generale"), 7)
+            CType(Me.edAnagenda, NTSTextBoxNum).NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022712013224, "A anagraf. generale"), 7)
             ' Accepts 0 to 9999.
-            CType(Me.edPuntoatt, SOLNONEXTextBoxNum).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022712169397, "Punto attività"), "0", 4, 0, 9999)
-            CType(Me.edAgente, SOLNONEXTextBoxNum).SOLNONEXSetParamTabe(oMenu, oApp.Tr(Me, 128230022712325570, "Agente"), 69)
-            CType(Me.edValuta, SOLNONEXTextBoxNum).SOLNONEXSetParamTabe(oMenu, oApp.Tr(Me, 128230022712481743, "Valuta"), 301)
+            CType(Me.edPuntoatt, NTSTextBoxNum).NTSSetParam(oMenu, oApp.Tr(Me, 128230022712169397, "Punto attività"), "0", 4, 0, 9999)
+            CType(Me.edAgente, NTSTextBoxNum).NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022712325570, "Agente"), 69)
+            CType(Me.edValuta, NTSTextBoxNum).NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022712481743, "Valuta"), 301)
 
             ' The four grouping options carry values "1" to "4". Code reading the selected option
             ' relies on these strings.
-            CType(Me.opPerDiConto, SOLNONEXRadioButton).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022712637916, "Per Ditta/conto"), "1")
-            CType(Me.opPerGrConto, SOLNONEXRadioButton).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022712794089, "Per Gruppo az./conto"), "2")
-            CType(Me.opPerDiAnag, SOLNONEXRadioButton).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022712950262, "Per Ditta/Cod.anagr.gen."), "3")
-            CType(Me.opPerGrAnag, SOLNONEXRadioButton).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128230022713106435, "Per Gruppo az./Cod.anagr.gen."), "4")
+            CType(Me.opPerDiConto, NTSRadioButton).NTSSetParam(oMenu, oApp.Tr(Me, 128230022712637916, "Per Ditta/conto"), "1")
+            CType(Me.opPerGrConto, NTSRadioButton).NTSSetParam(oMenu, oApp.Tr(Me, 128230022712794089, "Per Gruppo az./conto"), "2")
+            CType(Me.opPerDiAnag, NTSRadioButton).NTSSetParam(oMenu, oApp.Tr(Me, 128230022712950262, "Per Ditta/Cod.anagr.gen."), "3")
+            CType(Me.opPerGrAnag, NTSRadioButton).NTSSetParam(oMenu, oApp.Tr(Me, 128230022713106435, "Per Gruppo az./Cod.anagr.gen."), "4")
 
-            CType(Me.cbTipreg, SOLNONEXComboBox).SOLNONEXSetParam(oApp.Tr(Me, 128230022713262608, "Tipo registrazioni IVA"))
-            CType(Me.cbEscomp, SOLNONEXComboBox).SOLNONEXSetParam(oApp.Tr(Me, 128230022713418781, "Esercizio di competenza"))
-            CType(Me.cbTipoconto, SOLNONEXComboBox).SOLNONEXSetParam(oApp.Tr(Me, 128230022713574954, "Tipo conto"))
-            CType(Me.cbTipoelab, SOLNONEXComboBox).SOLNONEXSetParam(oApp.Tr(Me, 128230022713731127, "Tipo elaborazione"))
-            CType(Me.cbTipostampa, SOLNONEXComboBox).SOLNONEXSetParam(oApp.Tr(Me, 128230022713887300, "Tipo stampa"))
-            CType(Me.cbOrdinamento, SOLNONEXComboBox).SOLNONEXSetParam(oApp.Tr(Me, 128230022714043473, "Tipo ordinamento"))
+            CType(Me.cbTipreg, NTSComboBox).NTSSetParam(oApp.Tr(Me, 128230022713262608, "Tipo registrazioni IVA"))
+            CType(Me.cbEscomp, NTSComboBox).NTSSetParam(oApp.Tr(Me, 128230022713418781, "Esercizio di competenza"))
+            CType(Me.cbTipoconto, NTSComboBox).NTSSetParam(oApp.Tr(Me, 128230022713574954, "Tipo conto"))
+            CType(Me.cbTipoelab, NTSComboBox).NTSSetParam(oApp.Tr(Me, 128230022713731127, "Tipo elaborazione"))
+            CType(Me.cbTipostampa, NTSComboBox).NTSSetParam(oApp.Tr(Me, 128230022713887300, "Tipo stampa"))
+            CType(Me.cbOrdinamento, NTSComboBox).NTSSetParam(oApp.Tr(Me, 128230022714043473, "Tipo ordinamento"))
 
-            CType(Me.ckStampaFiltri, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 129282366497475011, "Stampa i filtri impostati in maschera in report"), "S", "N")
-            CType(Me.ckContiConSaldoPrec, SOLNONEXCheckBox).SOLNONEXSetParam(oMenu, oApp.Tr(Me, 129707691159229487, "Ometti conti con saldi uguali a zero"), "S", "N")
+            CType(Me.ckStampaFiltri, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 129282366497475011, "Stampa i filtri impostati in maschera in report"), "S", "N")
+            CType(Me.ckContiConSaldoPrec, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 129707691159229487, "Ometti conti con saldi uguali a zero"), "S", "N")
 
             'INIZIALIZZAZIONE DEL CONTROLLO DEI FILTRI AVANZATI.
-            Me.ceFiltriExt.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130415887234173832, "Filtri Estesi"), "BSCGPART", New CLE__CLDP())
+            Me.ceFiltriExt.NTSSetParam(oMenu, oApp.Tr(Me, 130415887234173832, "Filtri Estesi"), "BSCGPART", New CLE__CLDP())
             'aggiunta delle tabelle di anagrafica ai filtri estesi
             Me.ceFiltriExt.AggiungiTabella("ANAGRA")
             Me.ceFiltriExt.AggiungiTabella("PRINOT")
             Me.ceFiltriExt.AggiungiTabella("TABCAUC")
             Me.ceFiltriExt.InizializzaFiltri()
 
-            CType(Me.edEsaltro, SOLNONEXTextBoxNum).SOLNONEXSetParamZoom("ZOOMTABESCO")
+            CType(Me.edEsaltro, NTSTextBoxNum).NTSSetParamZoom("ZOOMTABESCO")
 
             ' Only print type and fiscal year are marked as required.
-            Me.cbTipostampa.SOLNONEXSetRichiesto()
-            Me.cbEscomp.SOLNONEXSetRichiesto()
+            Me.cbTipostampa.NTSSetRichiesto()
+            Me.cbEscomp.NTSSetRichiesto()
 
             ' The script hook runs last, so a script can override any setting made above.
-            Me.SOLNONEXScriptExec("InitControls", Me, Nothing)
+            Me.NTSScriptExec("InitControls", Me, Nothing)
 
         Catch ex As Exception
             strMessErr = CLN__STD.GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)

@@ -6,46 +6,46 @@ Partial Public Class FRMCGPART_F
     'Richiesto da Progettazione Windows Form
     Private components As System.ComponentModel.IContainer
 
-    Public WithEvents SolnonexBarManager1 As SOLNONEXBarManager
-    Public WithEvents tlbMain As SOLNONEXBar
+    Public WithEvents NtsBarManager1 As NTSBarManager
+    Public WithEvents tlbMain As NTSBar
     Public WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
     Public WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
     Public WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
     Public WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
-    Public WithEvents tlbZoom As SOLNONEXBarButtonItem
-    Public WithEvents tlbStampa As SOLNONEXBarButtonItem
-    Public WithEvents tlbStampaVideo As SOLNONEXBarButtonItem
-    Public WithEvents tlbGuida As SOLNONEXBarButtonItem
-    Public WithEvents tlbEsci As SOLNONEXBarButtonItem
-    Public WithEvents tlbUltimo As SOLNONEXBarButtonItem
-    Public WithEvents tlbStrumenti As SOLNONEXBarSubItem
-    Public WithEvents tlbImpostaStampante As SOLNONEXBarButtonItem
-    Public WithEvents tlbStampaGriglia As SOLNONEXBarButtonItem
-    Public WithEvents lbEscomplabel As SOLNONEXLabel
-    Public WithEvents cbEscomp As SOLNONEXComboBox
-    Public WithEvents edEsaltro As SOLNONEXTextBoxNum
-    Public WithEvents lbDatregini As SOLNONEXLabel
-    Public WithEvents edDatregini As SOLNONEXTextBoxData
-    Public WithEvents lbDatregfin As SOLNONEXLabel
-    Public WithEvents edDatregfin As SOLNONEXTextBoxData
-    Public WithEvents edContoa As SOLNONEXTextBoxNum
-    Public WithEvents lbContoa As SOLNONEXLabel
-    Public WithEvents edContoda As SOLNONEXTextBoxNum
-    Public WithEvents lbContoda As SOLNONEXLabel
-    Public WithEvents fmRegistraz As SOLNONEXGroupBox
-    Public WithEvents cbTipreg As SOLNONEXComboBox
-    Public WithEvents lbTipiva As SOLNONEXLabel
-    Public WithEvents lbDescr As SOLNONEXLabel
-    Public WithEvents edDescr As SOLNONEXTextBoxStr
-    Public WithEvents cbTipoconto As SOLNONEXComboBox
-    Public WithEvents lbTipoconto As SOLNONEXLabel
-    Public WithEvents lbDatregfinNota As SOLNONEXLabel
-    Public WithEvents lbDatreginiNota As SOLNONEXLabel
-    Public WithEvents fmStampa As SOLNONEXGroupBox
-    Public WithEvents lbOrdinamento As SOLNONEXLabel
-    Public WithEvents ckConsesprecNoDop As SOLNONEXCheckBox
-    Public WithEvents ckConsesprec As SOLNONEXCheckBox
-    Public WithEvents cbOrdinamento As SOLNONEXComboBox
+    Public WithEvents tlbZoom As NTSBarButtonItem
+    Public WithEvents tlbStampa As NTSBarButtonItem
+    Public WithEvents tlbStampaVideo As NTSBarButtonItem
+    Public WithEvents tlbGuida As NTSBarButtonItem
+    Public WithEvents tlbEsci As NTSBarButtonItem
+    Public WithEvents tlbUltimo As NTSBarButtonItem
+    Public WithEvents tlbStrumenti As NTSBarSubItem
+    Public WithEvents tlbImpostaStampante As NTSBarButtonItem
+    Public WithEvents tlbStampaGriglia As NTSBarButtonItem
+    Public WithEvents lbEscomplabel As NTSLabel
+    Public WithEvents cbEscomp As NTSComboBox
+    Public WithEvents edEsaltro As NTSTextBoxNum
+    Public WithEvents lbDatregini As NTSLabel
+    Public WithEvents edDatregini As NTSTextBoxData
+    Public WithEvents lbDatregfin As NTSLabel
+    Public WithEvents edDatregfin As NTSTextBoxData
+    Public WithEvents edContoa As NTSTextBoxNum
+    Public WithEvents lbContoa As NTSLabel
+    Public WithEvents edContoda As NTSTextBoxNum
+    Public WithEvents lbContoda As NTSLabel
+    Public WithEvents fmRegistraz As NTSGroupBox
+    Public WithEvents cbTipreg As NTSComboBox
+    Public WithEvents lbTipiva As NTSLabel
+    Public WithEvents lbDescr As NTSLabel
+    Public WithEvents edDescr As NTSTextBoxStr
+    Public WithEvents cbTipoconto As NTSComboBox
+    Public WithEvents lbTipoconto As NTSLabel
+    Public WithEvents lbDatregfinNota As NTSLabel
+    Public WithEvents lbDatreginiNota As NTSLabel
+    Public WithEvents fmStampa As NTSGroupBox
+    Public WithEvents lbOrdinamento As NTSLabel
+    Public WithEvents ckConsesprecNoDop As NTSCheckBox
+    Public WithEvents ckConsesprec As NTSCheckBox
+    Public WithEvents cbOrdinamento As NTSComboBox
 
 #Region "Private Const"
 
