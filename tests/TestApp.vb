@@ -1,0 +1,101 @@
+Imports System.Threading
+
+<Assembly: Apartment(ApartmentState.STA)>
+
+''' <summary>The application as the start creates it, with its messages recorded and answered from
+''' a queue (Yes when empty) instead of shown.</summary>
+Public Class TestApp
+    Inherits CLE__APP
+
+    Public ReadOnly Messaggi As New List(Of String)
+    Public ReadOnly Risposte As New Queue(Of DialogResult)
+
+    Private Function Registra(ByVal strText As String) As DialogResult
+        Messaggi.Add(strText)
+        Return If(Risposte.Count > 0, Risposte.Dequeue(), DialogResult.Yes)
+    End Function
+
+    Public Overrides Function MsgBoxErr(ByVal strText As String) As DialogResult
+        Return Registra(strText)
+    End Function
+
+    Public Overrides Function MsgBoxInfo(ByVal strText As String) As DialogResult
+        Return Registra(strText)
+    End Function
+
+    Public Overrides Function MsgBoxInfoYesNo_DefYes(ByVal strText As String) As DialogResult
+        Return Registra(strText)
+    End Function
+
+    Public Overrides Function MsgBoxInfoYesNo_DefNo(ByVal strText As String) As DialogResult
+        Return Registra(strText)
+    End Function
+End Class
+
+''' <summary>Fresh demo database, program start and the modal windows a test answers.</summary>
+Public MustInherit Class ProgramTest
+
+    Protected oApp As TestApp
+    Protected oMenu As CLE__MENU
+
+    <SetUp>
+    Public Sub CaricaDatabase()
+        Dim strDir As String = IO.Path.Combine(TestContext.CurrentContext.TestDirectory, "db")
+        oApp = New TestApp
+        oApp.Execute("DROP SCHEMA public CASCADE; CREATE SCHEMA public;")
+        oApp.Execute(IO.File.ReadAllText(IO.Path.Combine(strDir, "schema.sql")))
+        oApp.Execute(IO.File.ReadAllText(IO.Path.Combine(strDir, "demo.sql")))
+        oMenu = New CLE__MENU(oApp)
+    End Sub
+
+    <TearDown>
+    Public Sub ChiudiFinestre()
+        For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+            f.Dispose()
+        Next
+        oApp.Conn.Close()
+    End Sub
+
+    ''' <summary>Opens a program as the start does and waits for its first activation.</summary>
+    Protected Function Apri(Of T As Form)(Optional ByVal strParam As String = "") As T
+        Dim oParam As CLE__CLDP = If(strParam = "", Nothing, New CLE__CLDP With {.strParam = strParam, .strNomProg = "BSCGPART"})
+        Dim frm As T = CType(oMenu.CreaChild("SytaVan", GetType(T).Name, "DEMO", oParam, ""), T)
+        frm.Show()
+        frm.Activate()
+        Attendi()
+        Return frm
+    End Function
+
+    Protected Shared Sub Attendi(Optional ByVal nMs As Integer = 300)
+        Dim t As Date = Now.AddMilliseconds(nMs)
+        While Now < t
+            Application.DoEvents()
+            Thread.Sleep(10)
+        End While
+    End Sub
+
+    ''' <summary>Runs azione on the next window of type T that opens (a modal one included), then closes it.</summary>
+    Protected Shared Sub QuandoAperta(Of T As Form)(ByVal azione As Action(Of T), Optional ByVal strNome As String = "")
+        Dim tmr As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler tmr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms
+                                     If TypeOf f Is T AndAlso f.Visible AndAlso (strNome = "" OrElse f.Name = strNome) Then
+                                         tmr.Stop()
+                                         tmr.Dispose()
+                                         azione(CType(f, T))
+                                         If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                         Exit For
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>Types a value in a field and leaves it, as the user does.</summary>
+    Protected Shared Sub Digita(ByVal ed As DevExpress.XtraEditors.BaseEdit, ByVal strText As String)
+        ed.Focus()
+        Application.DoEvents()
+        ed.Text = strText
+        ed.DoValidate()
+    End Sub
+End Class
