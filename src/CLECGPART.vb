@@ -20,7 +20,7 @@ Public Class CLECGPART
     ''' <summary>The values of strWhere's parameters @p0, @p1, ...</summary>
     Private oWhereArgs As New List(Of Object)
     Private dsRighe As DataSet
-    Private swLog As IO.StreamWriter
+    Private strLogFile As String = ""
 
     Public Function Init(ByVal App As CLE__APP, ByVal oScript As Object, ByVal oCleComm As Object, ByVal strOpz As String, ByVal bRemoting As Boolean, ByVal strServer As String, ByVal strPort As String) As Boolean
         oApp = App
@@ -411,18 +411,18 @@ Public Class CLECGPART
     ''' <summary>BSCGPART.log in the program folder: START opens it (anew unless appending) and zeroes
     ''' nCountLog, STOP closes it.</summary>
     Public Function LogWrite(ByVal strAzione As String, Optional ByVal bAppend As Boolean = False) As Boolean
-        If swLog IsNot Nothing Then swLog.Close()
-        swLog = Nothing
+        strLogFile = ""
         If strAzione = "START" Then
-            swLog = New IO.StreamWriter(IO.Path.Combine(oApp.Dir, "BSCGPART.log"), bAppend)
+            strLogFile = IO.Path.Combine(oApp.Dir, "BSCGPART.log")
+            If Not bAppend Then IO.File.WriteAllText(strLogFile, "")
             nCountLog = 0
         End If
         Return True
     End Function
 
     Private Sub ScriviLog(ByVal strRiga As String)
-        If swLog Is Nothing Then Return
-        swLog.WriteLine(strRiga)
+        If strLogFile = "" Then Return
+        IO.File.AppendAllText(strLogFile, strRiga & Environment.NewLine)
         nCountLog += 1
     End Sub
 #End Region

@@ -213,23 +213,23 @@ Partial Class FRMCGGRPA
         '
         Me.lbConto.Location = New System.Drawing.Point(6, 6)
         Me.lbConto.Name = "lbConto"
-        Me.lbConto.Size = New System.Drawing.Size(520, 16)
+        Me.lbConto.Size = New System.Drawing.Size(400, 16)
         Me.lbConto.Text = "Conto:"
         Me.lbConto.AutoSize = False
         '
         'lbContocount
         '
-        Me.lbContocount.Location = New System.Drawing.Point(540, 6)
+        Me.lbContocount.Location = New System.Drawing.Point(410, 6)
         Me.lbContocount.Name = "lbContocount"
-        Me.lbContocount.Size = New System.Drawing.Size(120, 16)
+        Me.lbContocount.Size = New System.Drawing.Size(110, 16)
         Me.lbContocount.Text = "Conto 0 / 0"
         Me.lbContocount.AutoSize = False
         '
         'lbDate
         '
-        Me.lbDate.Location = New System.Drawing.Point(670, 6)
+        Me.lbDate.Location = New System.Drawing.Point(530, 6)
         Me.lbDate.Name = "lbDate"
-        Me.lbDate.Size = New System.Drawing.Size(220, 16)
+        Me.lbDate.Size = New System.Drawing.Size(360, 16)
         Me.lbDate.Text = ""
         Me.lbDate.AutoSize = False
         '

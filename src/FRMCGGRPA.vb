@@ -95,7 +95,7 @@ Partial Public Class FRMCGGRPA
   
   Public nEscomp As Integer = 0
   Public nEscompp As Integer = 0
-  Public oFrmPart As FRMCGPART = Nothing
+  Public oFrmPart As Object = Nothing
   
   Public strCaption As String = ""
   

@@ -249,7 +249,7 @@ Partial Public Class FRMCGPART_F
             oGRPART = CType(NTSNewFormModal("FRMCGGRPA"), FRMCGGRPA)
             oGRPART.Init(oMenu, Nothing, DittaCorrente, Nothing)
 
-            oGRPART.oFrmPart = CType(NTSNewFormModal("FRMCGPART"), FRMCGPART)
+            oGRPART.oFrmPart = Me
             oGRPART.lbDate.Text = oApp.Tr(Me, 130537727982951659, "Es. |" + Me.cbEscomp.Text + _
                                 "|,  dal |" + strDatini + _
                                 "| al |" + strDatfin + "|")

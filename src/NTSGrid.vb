@@ -53,53 +53,29 @@ Public Class NTSGridView
         Return MessageBox.Show("Salvare le modifiche?", NTSTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
     End Function
 
-    ''' <summary>A preview of the visible columns and rows, with the title, the header and the footer.</summary>
+    ''' <summary>A preview of the visible columns and rows, with the title, the header and the footer,
+    ''' in a window of its own.</summary>
     Public Sub NTSPrintPreview(ByVal strHeader As String, ByVal strFooter As String)
-        Dim doc As New NTSGridPrintDocument
-        doc.Lines.Add(NTSTitle)
-        doc.Lines.AddRange(strHeader.Replace(vbCrLf, vbLf).Split(CChar(vbLf)))
-        doc.Lines.Add("")
+        Dim righe As New List(Of String) From {NTSTitle}
+        righe.AddRange(strHeader.Replace(vbCrLf, vbLf).Split(CChar(vbLf)))
+        righe.Add("")
         Dim cols As New List(Of DataGridViewColumn)
         For Each c As DataGridViewColumn In Table.Columns
             If c.Visible Then cols.Add(c)
         Next
         cols.Sort(Function(a, b) a.DisplayIndex.CompareTo(b.DisplayIndex))
-        doc.Lines.Add(String.Join(" | ", cols.ConvertAll(Function(c) c.HeaderText).ToArray))
+        righe.Add(String.Join(" | ", cols.ConvertAll(Function(c) c.HeaderText).ToArray))
         For Each r As DataGridViewRow In Table.Rows
             Dim row As DataGridViewRow = r
-            doc.Lines.Add(String.Join(" | ", cols.ConvertAll(Function(c) CLN__STD.NTSCStr(row.Cells(c.Index).FormattedValue)).ToArray))
+            righe.Add(String.Join(" | ", cols.ConvertAll(Function(c) CLN__STD.NTSCStr(row.Cells(c.Index).FormattedValue)).ToArray))
         Next
-        doc.Lines.Add("")
-        doc.Lines.Add(strFooter)
-        Using dlg As New PrintPreviewDialog With {.Document = doc, .Text = NTSTitle, .Width = 900, .Height = 650}
-            dlg.ShowDialog()
+        righe.Add("")
+        righe.Add(strFooter)
+        Using frm As New Form With {.Name = "NTSPrintPreview", .Text = NTSTitle, .Width = 900, .Height = 600}
+            frm.Controls.Add(New TextBox With {.Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Both, .WordWrap = False, .Dock = DockStyle.Fill,
+                                               .Font = New Font(FontFamily.GenericMonospace, 8), .Text = String.Join(vbCrLf, righe.ToArray)})
+            frm.ShowDialog()
         End Using
-    End Sub
-End Class
-
-''' <summary>The pages of a grid's preview: its lines of text, one after the other.</summary>
-Public Class NTSGridPrintDocument
-    Inherits System.Drawing.Printing.PrintDocument
-
-    Public ReadOnly Lines As New List(Of String)
-    Private nNext As Integer
-
-    Protected Overrides Sub OnBeginPrint(ByVal e As System.Drawing.Printing.PrintEventArgs)
-        MyBase.OnBeginPrint(e)
-        nNext = 0
-    End Sub
-
-    Protected Overrides Sub OnPrintPage(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        MyBase.OnPrintPage(e)
-        Using f As New Font(FontFamily.GenericMonospace, 7)
-            Dim y As Single = e.MarginBounds.Top
-            While nNext < Lines.Count AndAlso y + f.Height < e.MarginBounds.Bottom
-                e.Graphics.DrawString(Lines(nNext), f, Brushes.Black, e.MarginBounds.Left, y)
-                y += f.Height
-                nNext += 1
-            End While
-        End Using
-        e.HasMorePages = nNext < Lines.Count
     End Sub
 End Class
 

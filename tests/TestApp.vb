@@ -40,6 +40,7 @@ Public MustInherit Class ProgramTest
 
     <SetUp>
     Public Sub CaricaDatabase()
+        ErroreInFinestra = Nothing
         Dim strDir As String = IO.Path.Combine(TestContext.CurrentContext.TestDirectory, "db")
         oApp = New TestApp
         oApp.Execute("DROP SCHEMA public CASCADE; CREATE SCHEMA public;")
@@ -74,6 +75,9 @@ Public MustInherit Class ProgramTest
         End While
     End Sub
 
+    ''' <summary>The failure of the last check run in a window opened by the program.</summary>
+    Protected Shared ErroreInFinestra As Exception
+
     ''' <summary>Runs azione on the next window of type T that opens (a modal one included), then closes it.</summary>
     Protected Shared Sub QuandoAperta(Of T As Form)(ByVal azione As Action(Of T), Optional ByVal strNome As String = "")
         Dim tmr As New System.Windows.Forms.Timer With {.Interval = 50}
@@ -82,8 +86,13 @@ Public MustInherit Class ProgramTest
                                      If TypeOf f Is T AndAlso f.Visible AndAlso (strNome = "" OrElse f.Name = strNome) Then
                                          tmr.Stop()
                                          tmr.Dispose()
-                                         azione(CType(f, T))
-                                         If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                         Try
+                                             azione(CType(f, T))
+                                         Catch ex As Exception
+                                             ErroreInFinestra = ex
+                                         Finally
+                                             If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                         End Try
                                          Exit For
                                      End If
                                  Next

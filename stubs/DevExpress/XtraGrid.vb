@@ -93,6 +93,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 AddHandler value.Table.CurrentCellChanged, AddressOf CurrentCellChanged
                 AddHandler value.Table.RowValidating, AddressOf RowValidating
                 AddHandler value.Table.DataBindingComplete, Sub() CurrentCellChanged(Nothing, EventArgs.Empty)
+                AddHandler value.Table.CellFormatting, AddressOf CellFormatting
+                AddHandler value.Table.CellParsing, AddressOf CellParsing
             End Set
         End Property
 
@@ -130,9 +132,12 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Public Sub SelectRow(ByVal rowHandle As Integer)
             If _grid Is Nothing OrElse rowHandle < 0 OrElse rowHandle >= Table.Rows.Count Then Return
-            Dim col As DataGridViewColumn = Table.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
-            If col Is Nothing Then Return
-            Table.CurrentCell = Table.Rows(rowHandle).Cells(col.Index)
+            For Each col As DataGridViewColumn In Table.Columns
+                If col.Visible Then
+                    Table.CurrentCell = Table.Rows(rowHandle).Cells(col.Index)
+                    Exit For
+                End If
+            Next
             Table.Rows(rowHandle).Selected = True
         End Sub
 
@@ -179,7 +184,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Dim c As DataGridViewColumn
             If TypeOf gc.ColumnEdit Is RepositoryItemCheckEdit Then
                 Dim ce As RepositoryItemCheckEdit = CType(gc.ColumnEdit, RepositoryItemCheckEdit)
-                c = New DataGridViewCheckBoxColumn With {.TrueValue = ce.ValueChecked, .FalseValue = ce.ValueUnchecked}
+                c = New DataGridViewCheckBoxColumn With {.ValueType = GetType(Boolean)}
             ElseIf TypeOf gc.ColumnEdit Is RepositoryItemLookUpEdit Then
                 Dim le As RepositoryItemLookUpEdit = CType(gc.ColumnEdit, RepositoryItemLookUpEdit)
                 c = New DataGridViewComboBoxColumn With {.DataSource = le.DataSource, .DisplayMember = le.DisplayMember,
@@ -210,6 +215,22 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 c.Visible = gc.Visible
                 c.ReadOnly = bReadOnlyField OrElse Not gc.OptionsColumn.AllowEdit
             Next
+        End Sub
+
+        ''' <summary>A check column shows ticked the cells whose value is the editor's ValueChecked.</summary>
+        Private Sub CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs)
+            Dim ce As RepositoryItemCheckEdit = TryCast(CType(Table.Columns(e.ColumnIndex).Tag, GridColumn).ColumnEdit, RepositoryItemCheckEdit)
+            If ce Is Nothing Then Return
+            e.Value = Object.Equals(e.Value, ce.ValueChecked)
+            e.FormattingApplied = True
+        End Sub
+
+        ''' <summary>A ticked check cell stores ValueChecked, an unticked one ValueUnchecked.</summary>
+        Private Sub CellParsing(ByVal sender As Object, ByVal e As DataGridViewCellParsingEventArgs)
+            Dim ce As RepositoryItemCheckEdit = TryCast(CType(Table.Columns(e.ColumnIndex).Tag, GridColumn).ColumnEdit, RepositoryItemCheckEdit)
+            If ce Is Nothing Then Return
+            e.Value = If(TypeOf e.Value Is Boolean AndAlso CBool(e.Value), ce.ValueChecked, ce.ValueUnchecked)
+            e.ParsingApplied = True
         End Sub
 
         Private Sub CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs)
