@@ -2,20 +2,6 @@
 Public Class GrigliaTests
     Inherits ProgramTest
 
-    ''' <summary>Opens the grid from the filter form and runs verifica on it before it closes.</summary>
-    Private Sub InGriglia(ByVal frm As Object, ByVal verifica As Action(Of FRMCGGRPA))
-        Dim bAperta As Boolean = False
-        oApp.Risposte.Enqueue(DialogResult.No)
-        QuandoAperta(Of FRMCGGRPA)(Sub(g)
-                                       bAperta = True
-                                       verifica(g)
-                                   End Sub)
-        frm.tlbStampaGriglia.PerformClick()
-        Attendi()
-        If ErroreInFinestra IsNot Nothing Then Throw ErroreInFinestra
-        Assert.IsTrue(bAperta, "griglia non aperta: " & String.Join(" / ", oApp.Messaggi.ToArray))
-    End Sub
-
     Private Function Valore(ByVal strSql As String, ByVal ParamArray args() As Object) As Object
         Return oApp.ExecuteScalar(strSql, args)
     End Function

@@ -100,6 +100,20 @@ Public MustInherit Class ProgramTest
         tmr.Start()
     End Sub
 
+    ''' <summary>Opens the grid from the filter form and runs verifica on it before it closes.</summary>
+    Protected Sub InGriglia(ByVal frm As Object, ByVal verifica As Action(Of FRMCGGRPA))
+        Dim bAperta As Boolean = False
+        oApp.Risposte.Enqueue(DialogResult.No)
+        QuandoAperta(Of FRMCGGRPA)(Sub(g)
+                                       bAperta = True
+                                       verifica(g)
+                                   End Sub)
+        frm.tlbStampaGriglia.PerformClick()
+        Attendi()
+        If ErroreInFinestra IsNot Nothing Then Throw ErroreInFinestra
+        Assert.IsTrue(bAperta, "griglia non aperta: " & String.Join(" / ", oApp.Messaggi.ToArray))
+    End Sub
+
     ''' <summary>Types a value in a field and leaves it, as the user does.</summary>
     Protected Shared Sub Digita(ByVal ed As DevExpress.XtraEditors.BaseEdit, ByVal strText As String)
         ed.Focus()
