@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
-# Builds SytaVan and runs its tests on a clean machine: installs Mono, Xvfb, a window manager and
-# PostgreSQL when missing, creates the database from src/db, then runs the NUnit tests under Xvfb.
+# Builds SytaVan and runs its tests on a clean machine: installs Mono, Xvfb, a window manager,
+# CUPS with a PDF printer and PostgreSQL when missing, creates the database from src/db, then runs the NUnit tests under Xvfb.
 set -euo pipefail
 cd "$(dirname "$0")"
 
@@ -10,6 +10,8 @@ command -v Xvfb >/dev/null || need+=(xvfb)
 command -v openbox >/dev/null || need+=(openbox)
 command -v xdotool >/dev/null || need+=(xdotool)
 command -v pg_ctlcluster >/dev/null || need+=(postgresql)
+command -v cupsd >/dev/null || need+=(cups)
+[ -e /usr/lib/cups/backend/cups-pdf ] || need+=(printer-driver-cups-pdf)
 if [ ${#need[@]} -gt 0 ]; then
   apt-get update -qq
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
@@ -20,6 +22,14 @@ service postgresql start >/dev/null
 su postgres -c "psql -q -tc \"SELECT 1 FROM pg_roles WHERE rolname = 'sytavan'\" | grep -q 1 || psql -q -c \"CREATE ROLE sytavan LOGIN PASSWORD 'sytavan'\""
 su postgres -c "psql -q -c 'DROP DATABASE IF EXISTS sytavan' -c 'CREATE DATABASE sytavan OWNER sytavan'"
 PGPASSWORD=sytavan psql -q -v ON_ERROR_STOP=1 -h localhost -U sytavan sytavan -f src/db/schema.sql -f src/db/demo.sql
+
+# Two printers for the prints: PDF (the default) and Ufficio, both writing PDF files.
+service cups start >/dev/null
+ppd=$(lpinfo -m | grep -m1 -i 'CUPS-PDF' | cut -d' ' -f1)
+for p in PDF Ufficio; do
+  lpstat -p "$p" >/dev/null 2>&1 || lpadmin -p "$p" -v cups-pdf:/ -E -m "$ppd" 2>/dev/null
+done
+lpadmin -d PDF
 
 dotnet build SytaVan.sln -v q -nologo
 

@@ -127,7 +127,7 @@ Public Class CLE__MENU
     End Function
 
     ''' <summary>The company chooser, the current one preselected; the current one on cancel.</summary>
-    Protected Overridable Function ScegliDitta(ByVal strDitta As String) As String
+    Private Function ScegliDitta(ByVal strDitta As String) As String
         Dim dtt As DataTable = App.OpenQuery("SELECT codditt AS codice, tb_azrags AS descrizione FROM tabanaz ORDER BY codditt")
         Using frm As New FRM__ZOOM(dtt, False, Nothing, strDitta)
             frm.Text = "Cambia ditta"
@@ -188,11 +188,19 @@ Public Class CLE__MENU
         Return If(PrintEngine.Start(nJob, strPrinter) <> "", 1, 0)
     End Function
 
-    ''' <summary>"Imposta stampante": the printer the next prints use.</summary>
-    Public Overridable Sub ReportImposta(ByVal frm As Object)
-        Using dlg As New PrintDialog With {.UseEXDialog = True}
-            If strStampante <> "" Then dlg.PrinterSettings.PrinterName = strStampante
-            If dlg.ShowDialog() = DialogResult.OK Then strStampante = dlg.PrinterSettings.PrinterName
+    ''' <summary>"Imposta stampante": a chooser of the installed printers, the one the next prints use
+    ''' preselected; the choice stays on cancel.</summary>
+    Public Sub ReportImposta(ByVal frm As Object)
+        Dim dtt As New DataTable
+        dtt.Columns.Add("codice", GetType(String))
+        dtt.Columns.Add("descrizione", GetType(String))
+        Dim strPredefinita As String = New Drawing.Printing.PrinterSettings().PrinterName
+        For Each strNome As String In Drawing.Printing.PrinterSettings.InstalledPrinters
+            dtt.Rows.Add(strNome, If(strNome = strPredefinita, "predefinita", ""))
+        Next
+        Using f As New FRM__ZOOM(dtt, False, Nothing, If(strStampante <> "", strStampante, strPredefinita))
+            f.Text = "Imposta stampante"
+            If f.ShowDialog() = DialogResult.OK AndAlso f.strScelta <> "" Then strStampante = f.strScelta
         End Using
     End Sub
 #End Region
