@@ -43,7 +43,7 @@ openbox >/dev/null 2>&1 &
 
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/nunit.consolerunner/3.16.3/tools/nunit3-console.exe"
 set +e
-mono "$runner" tests/bin/Debug/net48/SytaVan.Tests.dll --noresult | tee /tmp/sytavan-tests.log
+timeout 1500 mono "$runner" tests/bin/Debug/net48/SytaVan.Tests.dll --noresult | tee /tmp/sytavan-tests.log
 rc=${PIPESTATUS[0]}
 set -e
 summary=$(grep -m1 "Test Count:" /tmp/sytavan-tests.log || true)

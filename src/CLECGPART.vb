@@ -147,6 +147,11 @@ Public Class CLECGPART
     ''' <summary>The journal rows joined to their account and causal, with the selection's parameters
     ''' followed by the extra values.</summary>
     Private Function Righe(ByVal strSelect As String, ByVal strCondizione As String, ByVal strCoda As String, ByVal ParamArray extra() As Object) As DataTable
+        Return RigheDi("prinot", strSelect, strCondizione, strCoda, extra)
+    End Function
+
+    ''' <summary>The same from another table of journal rows (TTPRINOTX), read as prinot.</summary>
+    Private Function RigheDi(ByVal strTabella As String, ByVal strSelect As String, ByVal strCondizione As String, ByVal strCoda As String, ByVal extra() As Object) As DataTable
         Dim args As New List(Of Object)(oWhereArgs)
         Dim n As Integer = args.Count
         For i As Integer = 0 To extra.Length - 1
@@ -154,7 +159,7 @@ Public Class CLECGPART
             strCoda = strCoda.Replace("@x" & i, "@p" & (n + i))
             args.Add(extra(i))
         Next
-        Return oApp.OpenQuery("SELECT " & strSelect & " FROM prinot LEFT JOIN anagra ON anagra.codditt = prinot.codditt AND anagra.an_conto = prinot.pn_conto " &
+        Return oApp.OpenQuery("SELECT " & strSelect & " FROM " & strTabella & " prinot LEFT JOIN anagra ON anagra.codditt = prinot.codditt AND anagra.an_conto = prinot.pn_conto " &
                               "LEFT JOIN tabcauc ON tabcauc.codditt = prinot.codditt AND tabcauc.tb_codcauc = prinot.pn_causale WHERE " & strCondizione & " " & strCoda, args.ToArray)
     End Function
 
@@ -259,12 +264,7 @@ Public Class CLECGPART
             "CAST(0 AS numeric(18,2)) AS xx_saldo, CAST(0 AS numeric(18,2)) AS xx_saldov"
         Dim strCond As String = strWhereSel & If(lConto = -1, "", " AND prinot.pn_conto = @x0")
         If bAccorpa Then strCond &= " AND prinot.instid = @x1"
-        Dim dtt As DataTable
-        If bAccorpa Then
-            dtt = RigheDa("ttprinotx", strSel, strCond, lConto, lIITTprinotx)
-        Else
-            dtt = Righe(strSel, strCond, "ORDER BY prinot.pn_conto, prinot.pn_datreg, prinot.pn_numreg, prinot.pn_riga", lConto)
-        End If
+        Dim dtt As DataTable = RigheDi(If(bAccorpa, "ttprinotx", "prinot"), strSel, strCond, "ORDER BY prinot.pn_conto, prinot.pn_datreg, prinot.pn_numreg, prinot.pn_riga", New Object() {lConto, lIITTprinotx})
         If strTipo = "A" Then
             Dim partite As New Dictionary(Of String, Decimal())
             For Each dr As DataRow In dtt.Rows
@@ -304,17 +304,6 @@ Public Class CLECGPART
         End If
         dsRighe = ds
         Return True
-    End Function
-
-    Private Function RigheDa(ByVal strTabella As String, ByVal strSelect As String, ByVal strCondizione As String, ByVal lConto As Integer, ByVal lInst As Integer) As DataTable
-        Dim args As New List(Of Object)(oWhereArgs)
-        Dim n As Integer = args.Count
-        strCondizione = strCondizione.Replace("@x0", "@p" & n).Replace("@x1", "@p" & (n + 1))
-        args.Add(lConto)
-        args.Add(lInst)
-        Return oApp.OpenQuery("SELECT " & strSelect & " FROM " & strTabella & " prinot LEFT JOIN anagra ON anagra.codditt = prinot.codditt AND anagra.an_conto = prinot.pn_conto " &
-                              "LEFT JOIN tabcauc ON tabcauc.codditt = prinot.codditt AND tabcauc.tb_codcauc = prinot.pn_causale WHERE " & strCondizione &
-                              " ORDER BY prinot.pn_conto, prinot.pn_datreg, prinot.pn_numreg, prinot.pn_riga", args.ToArray)
     End Function
 
     Private Shared Function ChiavePartita(ByVal dr As DataRow) As String

@@ -1,4 +1,3 @@
-Imports Npgsql
 
 ''' <summary>The running application: its folders, the current company and operator, the amount
 ''' formats, the messages it shows and the open database connection.</summary>

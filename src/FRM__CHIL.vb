@@ -225,7 +225,6 @@ Public Class FRM__CHIL
     Public Sub NTSCallStandardZoom()
         Dim ed As NTSTextBox = TryCast(NTSFindControlForZoom(), NTSTextBox)
         If ed Is Nothing Then Return
-        If ed.RaiseZoomGest("ZOOM") Then Return
         Dim strZoom As String = If(ed.NTSZoom <> "", ed.NTSZoom, CLE__ZOOM.ZoomDiTabella(ed.NTSTabe))
         If strZoom = "" Then Return
         NTSZOOM.strIn = ed.Text

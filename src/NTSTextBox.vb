@@ -18,8 +18,31 @@ Public Class NTSTextBox
     Public Property NTSZoom As String = ""
     Public Property OldEditValue As Object = ""
 
+    ''' <summary>The accounts whose description contains the text typed in an account field.</summary>
+    Public ReadOnly NTSAutocompletamento As New ContextMenuStrip
+
     Public Sub New()
         AddHandler ButtonClick, Sub() RaiseZoomGest("OPEN")
+        AddHandler Box.TextChanged, AddressOf Autocompleta
+    End Sub
+
+    ''' <summary>In an account field (table 3), a description typed offers the matching accounts that
+    ''' the form gives (NTSGetDataAutocompletamento); picking one sets its code.</summary>
+    Private Sub Autocompleta(ByVal sender As Object, ByVal e As EventArgs)
+        Dim frm As FRM__CHIL = TryCast(FindForm(), FRM__CHIL)
+        Dim strText As String = Text.Trim
+        If NTSTabe <> 3 OrElse frm Is Nothing OrElse frm.oApp Is Nothing OrElse strText.Length < 2 OrElse IsNumeric(strText) Then Return
+        Dim ds As DataSet = Nothing
+        If Not frm.NTSGetDataAutocompletamento("ANAGRA", strText, False, ds) OrElse ds Is Nothing Then Return
+        NTSAutocompletamento.Items.Clear()
+        For Each dr As DataRow In ds.Tables(0).Rows
+            Dim strCodice As String = dr(0).ToString
+            NTSAutocompletamento.Items.Add(strCodice & " - " & dr(1).ToString, Nothing, Sub()
+                                                                                  Text = strCodice
+                                                                                  DoValidate()
+                                                                              End Sub)
+        Next
+        If NTSAutocompletamento.Items.Count > 0 Then NTSAutocompletamento.Show(Me, New Point(0, Height))
     End Sub
 
     Public Sub NTSSetParamZoom(ByVal strZoom As String)

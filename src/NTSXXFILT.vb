@@ -6,7 +6,7 @@ Public Class NTSXXFILT
 
     Public oParent As Object = Nothing
     Public strNomeCampo As String = ""
-    Public ReadOnly grFilt As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = True}
+    Public ReadOnly grFilt As New NTSXXFILTGrid With {.Dock = DockStyle.Fill, .AllowUserToAddRows = True}
     Private oMenu As CLE__MENU
     Private ReadOnly tabelle As New List(Of String)
     ''' <summary>The type of each table.field: "N" number, "D" date, "S" text.</summary>
@@ -113,4 +113,15 @@ Public Class NTSXXFILT
             If frm.ShowDialog() = DialogResult.OK Then grFilt.CurrentRow.Cells(2).Value = frm.strScelta
         End Using
     End Sub
+End Class
+
+''' <summary>The rows of the extended filters: focused also while a cell is being edited.</summary>
+Public Class NTSXXFILTGrid
+    Inherits DataGridView
+
+    Public Overrides ReadOnly Property Focused As Boolean
+        Get
+            Return ContainsFocus
+        End Get
+    End Property
 End Class

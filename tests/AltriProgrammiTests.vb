@@ -62,9 +62,7 @@ Public Class AltriProgrammiTests
     <Test>
     Public Sub DatiSinteticiDittaConCtrlF7()
         Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
-        frm.Activate()
-        frm.edDescr.Focus()
-        Attendi(200)
+        Seleziona(frm.edDescr)
         Dim strDati As String = Mostrato(Sub() Process.Start("xdotool", "key ctrl+F7").WaitForExit())
         StringAssert.StartsWith("Dati sintetici ditta", strDati)
         StringAssert.Contains("Ditta: DEMO", strDati)

@@ -107,9 +107,7 @@ Public Class FiltriTests
         Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
         Dim strTesto As String = ""
         QuandoAperta(Of Form)(Sub(f) strTesto = f.Controls(0).Text, "NTSBigBox")
-        frm.Activate()
-        frm.edDescr.Focus()
-        Attendi(200)
+        Seleziona(frm.edDescr)
         Process.Start("xdotool", "key F1").WaitForExit()
         Attendi(500)
         StringAssert.StartsWith("VISUALIZZA/STAMPA PARTITARI", strTesto)

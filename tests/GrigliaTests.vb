@@ -235,4 +235,18 @@ Public Class GrigliaTests
         Assert.IsTrue(frm.Visible)
         Assert.IsTrue(frm.cbTipostampa.Enabled)
     End Sub
+
+    <Test>
+    Public Sub AccorpaUnisceLeRigheDelContoNellaStessaRegistrazione()
+        oMenu.SaveSettingBus("BSCGPART", "OPZIONI", ".", "Accorpa", "-1")
+        Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
+        Assert.IsFalse(frm.tlbNoModal.Enabled)
+        frm.edContoda.Text = "3003"
+        frm.edContoa.Text = "3003"
+        InGriglia(frm, Sub(g)
+                           Dim t As DataTable = g.dsPngr.Tables("PRINOT")
+                           Assert.AreEqual(1, t.Rows.Count)
+                           Assert.AreEqual(850D, t.Rows(0)!pn_dare)
+                       End Sub)
+    End Sub
 End Class

@@ -1,4 +1,3 @@
-Imports System.Threading
 
 <Assembly: Apartment(ApartmentState.STA)>
 
@@ -112,6 +111,14 @@ Public MustInherit Class ProgramTest
         Attendi()
         If ErroreInFinestra IsNot Nothing Then Throw ErroreInFinestra
         Assert.IsTrue(bAperta, "griglia non aperta: " & String.Join(" / ", oApp.Messaggi.ToArray))
+    End Sub
+
+    ''' <summary>Puts the focus on a control of the active form, as a click does.</summary>
+    Protected Shared Sub Seleziona(ByVal c As Control)
+        c.FindForm.Activate()
+        Attendi(100)
+        c.Focus()
+        Attendi(100)
     End Sub
 
     ''' <summary>Types a value in a field and leaves it, as the user does.</summary>

@@ -1,7 +1,6 @@
 ' Stand-in for the DevExpress toolbars (XtraBars), which cannot be had here: the bar manager puts each
 ' bar on its form as a ToolStrip of the bar's links, sub items open their links as a drop-down menu,
 ' and a click or the item's shortcut key raises ItemClick.
-Imports System.ComponentModel
 
 Namespace DevExpress.XtraBars
 

@@ -1,6 +1,5 @@
 ' Stand-in for the DevExpress WinForms editors (XtraEditors), which cannot be had here: each editor
 ' is a WinForms control holding a plain TextBox, CheckBox, RadioButton or ComboBox.
-Imports System.ComponentModel
 Imports DevExpress.Utils
 Imports DevExpress.XtraEditors.Controls
 Imports DevExpress.XtraEditors.Repository

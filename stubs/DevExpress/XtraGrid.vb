@@ -1,6 +1,5 @@
 ' Stand-in for the DevExpress grid (XtraGrid), which cannot be had here: the grid control shows its
 ' DataSource in a WinForms DataGridView through the columns of its view.
-Imports System.ComponentModel
 Imports DevExpress.XtraEditors.Repository
 Imports DevExpress.XtraGrid.Columns
 Imports DevExpress.XtraGrid.Views.Base

@@ -1,5 +1,4 @@
 ' Stand-in for the DevExpress tab control (XtraTab), which cannot be had here: a WinForms TabControl.
-Imports System.ComponentModel
 Imports DevExpress.Utils
 
 Namespace DevExpress.XtraTab
