@@ -2,6 +2,17 @@
 Public Class GrigliaTests
     Inherits ProgramTest
 
+    ''' <summary>Clicks the cell of the grid, as the user does.</summary>
+    Private Shared Sub Clic(ByVal g As FRMCGGRPA, ByVal strColonna As String, ByVal nRiga As Integer)
+        Dim dgv As DataGridView = CType(GetType(DevExpress.XtraGrid.GridControl).GetField("Table", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(g.grPngr), DataGridView)
+        Dim r As Drawing.Rectangle = dgv.GetCellDisplayRectangle(dgv.Columns(strColonna).Index, nRiga, False)
+        Dim p As Drawing.Point = dgv.PointToScreen(New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2))
+        g.Activate()
+        Attendi(200)
+        Process.Start("xdotool", "mousemove " & p.X & " " & p.Y & " click 1").WaitForExit()
+        Attendi(300)
+    End Sub
+
     Private Function Valore(ByVal strSql As String, ByVal ParamArray args() As Object) As Object
         Return oApp.ExecuteScalar(strSql, args)
     End Function
@@ -140,8 +151,7 @@ Public Class GrigliaTests
         Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
         frm.cbEscomp.SelectedValue = "C"
         InGriglia(frm, Sub(g)
-                           g.grvPngr.FocusedRowHandle = 0
-                           g.grvPngr.NTSGetCurrentDataRow()!pn_spunta = "S"
+                           Clic(g, "pn_spunta", 0)
                            g.tlbSalva.PerformClick()
                            Assert.AreEqual("S", Valore("SELECT pn_spunta FROM prinot WHERE codditt = 'DEMO' AND pn_numreg = 1 AND pn_conto = 1001 AND pn_escomp = 2026"))
                            g.cmdCalcspunte.PerformClick()

@@ -92,8 +92,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 AddHandler value.Table.CurrentCellChanged, AddressOf CurrentCellChanged
                 AddHandler value.Table.RowValidating, AddressOf RowValidating
                 AddHandler value.Table.DataBindingComplete, Sub() CurrentCellChanged(Nothing, EventArgs.Empty)
-                AddHandler value.Table.CellFormatting, AddressOf CellFormatting
-                AddHandler value.Table.CellParsing, AddressOf CellParsing
             End Set
         End Property
 
@@ -183,7 +181,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Dim c As DataGridViewColumn
             If TypeOf gc.ColumnEdit Is RepositoryItemCheckEdit Then
                 Dim ce As RepositoryItemCheckEdit = CType(gc.ColumnEdit, RepositoryItemCheckEdit)
-                c = New DataGridViewCheckBoxColumn With {.ValueType = GetType(Boolean)}
+                c = New DataGridViewCheckBoxColumn With {.CellTemplate = New ValueCheckBoxCell With {.ValueChecked = ce.ValueChecked, .ValueUnchecked = ce.ValueUnchecked}}
             ElseIf TypeOf gc.ColumnEdit Is RepositoryItemLookUpEdit Then
                 Dim le As RepositoryItemLookUpEdit = CType(gc.ColumnEdit, RepositoryItemLookUpEdit)
                 c = New DataGridViewComboBoxColumn With {.DataSource = le.DataSource, .DisplayMember = le.DisplayMember,
@@ -216,22 +214,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Next
         End Sub
 
-        ''' <summary>A check column shows ticked the cells whose value is the editor's ValueChecked.</summary>
-        Private Sub CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs)
-            Dim ce As RepositoryItemCheckEdit = TryCast(CType(Table.Columns(e.ColumnIndex).Tag, GridColumn).ColumnEdit, RepositoryItemCheckEdit)
-            If ce Is Nothing Then Return
-            e.Value = Object.Equals(e.Value, ce.ValueChecked)
-            e.FormattingApplied = True
-        End Sub
-
-        ''' <summary>A ticked check cell stores ValueChecked, an unticked one ValueUnchecked.</summary>
-        Private Sub CellParsing(ByVal sender As Object, ByVal e As DataGridViewCellParsingEventArgs)
-            Dim ce As RepositoryItemCheckEdit = TryCast(CType(Table.Columns(e.ColumnIndex).Tag, GridColumn).ColumnEdit, RepositoryItemCheckEdit)
-            If ce Is Nothing Then Return
-            e.Value = If(TypeOf e.Value Is Boolean AndAlso CBool(e.Value), ce.ValueChecked, ce.ValueUnchecked)
-            e.ParsingApplied = True
-        End Sub
-
         Private Sub CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs)
             Dim now As Integer = FocusedRowHandle
             If now = _focused Then Return
@@ -245,6 +227,39 @@ Namespace DevExpress.XtraGrid.Views.Grid
             RaiseEvent BeforeLeaveRow(Me, ra)
             e.Cancel = Not ra.Allow
         End Sub
+    End Class
+
+End Namespace
+
+Namespace DevExpress.XtraGrid.Views.Grid
+
+    ''' <summary>A check cell ticked when its value is ValueChecked; ticking stores ValueChecked, else ValueUnchecked.</summary>
+    Public Class ValueCheckBoxCell
+        Inherits DataGridViewCheckBoxCell
+
+        Public Property ValueChecked As Object = True
+        Public Property ValueUnchecked As Object = False
+
+        Public Overrides Function Clone() As Object
+            Dim c As ValueCheckBoxCell = CType(MyBase.Clone(), ValueCheckBoxCell)
+            c.ValueChecked = ValueChecked
+            c.ValueUnchecked = ValueUnchecked
+            Return c
+        End Function
+
+        ''' <summary>Whether the field holds ValueChecked: what the cell shows and edits.</summary>
+        Protected Overrides Function GetValue(ByVal rowIndex As Integer) As Object
+            Dim v As Object = MyBase.GetValue(rowIndex)
+            Return TypeOf v Is Boolean AndAlso CBool(v) OrElse Object.Equals(v, ValueChecked)
+        End Function
+
+        Protected Overrides Function GetFormattedValue(ByVal value As Object, ByVal rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, ByVal valueTypeConverter As TypeConverter, ByVal formattedValueTypeConverter As TypeConverter, ByVal context As DataGridViewDataErrorContexts) As Object
+            Return TypeOf value Is Boolean AndAlso CBool(value) OrElse Object.Equals(value, ValueChecked)
+        End Function
+
+        Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, ByVal formattedValueTypeConverter As TypeConverter, ByVal valueTypeConverter As TypeConverter) As Object
+            Return If(TypeOf formattedValue Is Boolean AndAlso CBool(formattedValue), ValueChecked, ValueUnchecked)
+        End Function
     End Class
 
 End Namespace
