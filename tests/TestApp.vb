@@ -84,14 +84,18 @@ Public MustInherit Class ProgramTest
                                  For Each f As Form In Application.OpenForms
                                      If TypeOf f Is T AndAlso f.Visible AndAlso (strNome = "" OrElse f.Name = strNome) Then
                                          tmr.Stop()
-                                         tmr.Dispose()
-                                         Try
-                                             azione(CType(f, T))
-                                         Catch ex As Exception
-                                             ErroreInFinestra = ex
-                                         Finally
-                                             If Not f.IsDisposed AndAlso f.Visible Then f.Close()
-                                         End Try
+                                         Dim frm As Form = f
+                                         ' Run from the message queue, not inside the timer's tick, so that the
+                                         ' windows the check opens get timers of their own.
+                                         frm.BeginInvoke(New MethodInvoker(Sub()
+                                                                               Try
+                                                                                   azione(CType(frm, T))
+                                                                               Catch ex As Exception
+                                                                                   ErroreInFinestra = ex
+                                                                               Finally
+                                                                                   If Not frm.IsDisposed AndAlso frm.Visible Then frm.Close()
+                                                                               End Try
+                                                                           End Sub))
                                          Exit For
                                      End If
                                  Next
