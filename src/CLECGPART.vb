@@ -67,7 +67,7 @@ Public Class CLECGPART
     End Function
 
     Public Function edValuta_Validated(ByVal nValuta As Integer, ByRef strDescr As String) As Boolean
-        Return ValCodice(nValuta, "SELECT tb_desvalu FROM tabvalu WHERE @p0 = @p0 AND tb_codvalu = @p1", "Valuta", strDescr, Nothing)
+        Return ValCodice(nValuta, "SELECT tb_desvalu FROM tabvalu WHERE tb_codvalu = @p1", "Valuta", strDescr, Nothing)
     End Function
 
     Public Function edPuntoatt_Validated(ByVal nPunto As Integer, ByRef strDescr As String, ByVal strEscomp As String, ByVal nEsaltro As Integer) As Boolean

@@ -25,12 +25,12 @@ Public Class CLE__ZOOM
     Private Shared Function QueryDi(ByVal strZoom As String) As String
         Select Case strZoom.ToUpper
             Case "ZOOMANAGRA" : Return "SELECT an_conto AS codice, an_descr1 AS descrizione, an_tipo AS tipo FROM anagra WHERE codditt = @p0 ORDER BY an_conto"
-            Case "ZOOMFXDI" : Return "SELECT codditt AS codice, tb_azrags AS descrizione FROM tabanaz WHERE @p0 = @p0 ORDER BY codditt"
+            Case "ZOOMFXDI" : Return "SELECT codditt AS codice, tb_azrags AS descrizione FROM tabanaz ORDER BY codditt"
             Case "ZOOMTABESCO" : Return "SELECT tb_codesco AS codice, tb_desesco AS descrizione FROM tabesco WHERE codditt = @p0 ORDER BY tb_codesco"
-            Case "ZOOMANAGEN" : Return "SELECT an_codanag AS codice, an_descr1 AS descrizione FROM anagen WHERE @p0 = @p0 ORDER BY an_codanag"
+            Case "ZOOMANAGEN" : Return "SELECT an_codanag AS codice, an_descr1 AS descrizione FROM anagen ORDER BY an_codanag"
             Case "ZOOMTABCAGE" : Return "SELECT tb_codcage AS codice, tb_descage AS descrizione FROM tabcage WHERE codditt = @p0 ORDER BY tb_codcage"
             Case "ZOOMTABCAUC" : Return "SELECT tb_codcauc AS codice, tb_descauc AS descrizione FROM tabcauc WHERE codditt = @p0 ORDER BY tb_codcauc"
-            Case "ZOOMTABVALU" : Return "SELECT tb_codvalu AS codice, tb_desvalu AS descrizione FROM tabvalu WHERE @p0 = @p0 ORDER BY tb_codvalu"
+            Case "ZOOMTABVALU" : Return "SELECT tb_codvalu AS codice, tb_desvalu AS descrizione FROM tabvalu ORDER BY tb_codvalu"
         End Select
         Return ""
     End Function

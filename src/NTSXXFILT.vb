@@ -107,7 +107,9 @@ Public Class NTSXXFILT
         Dim strCampo As String = CLN__STD.NTSCStr(grFilt.CurrentRow.Cells(0).Value)
         If Not tipi.ContainsKey(strCampo) Then Return
         Dim p() As String = strCampo.ToLower.Split("."c)
-        Dim dtt As DataTable = oMenu.App.OpenQuery("SELECT DISTINCT CAST(" & p(1) & " AS text) AS codice, CAST(" & p(1) & " AS text) AS descrizione FROM " & p(0) & " WHERE @p0 = @p0 ORDER BY 1", "")
+        Dim frmPadre As FRM__CHIL = TryCast(FindForm(), FRM__CHIL)
+        Dim dtt As DataTable = oMenu.App.OpenQuery("SELECT DISTINCT CAST(" & p(1) & " AS text) AS codice, CAST(" & p(1) & " AS text) AS descrizione FROM " & p(0) & " WHERE codditt = @p0 ORDER BY 1",
+                                                   If(frmPadre Is Nothing, oMenu.App.Ditta, frmPadre.DittaCorrente))
         Using frm As New FRM__ZOOM(dtt, False, Nothing, CLN__STD.NTSCStr(grFilt.CurrentRow.Cells(2).Value))
             frm.Text = "Zoom " & strCampo
             If frm.ShowDialog() = DialogResult.OK Then grFilt.CurrentRow.Cells(2).Value = frm.strScelta

@@ -93,6 +93,22 @@ Public Class FiltriTests
     End Sub
 
     <Test>
+    Public Sub LeRegoleDellaPaginaUnicaSeguonoTipoStampaEdElaborazione()
+        Dim frm As FRMCGPART_F = Apri(Of FRMCGPART_F)()
+        frm.cbTipostampa.SelectedValue = "A"
+        Assert.IsFalse(frm.cbEscomp.Enabled)
+        Assert.IsFalse(frm.edDatregini.Enabled)
+        Assert.AreEqual(New Date(1900, 1, 1).ToShortDateString, frm.edDatregini.Text)
+        Assert.IsFalse(frm.ckSaldo.Enabled)
+        frm.cbTipostampa.SelectedValue = "C"
+        frm.cbEscomp.SelectedValue = "A"
+        Assert.IsTrue(frm.edEsaltro.Visible)
+        frm.cbTipoelab.SelectedValue = "D"
+        Assert.IsFalse(frm.edContoda.Enabled)
+        Assert.AreEqual("0", frm.edContoda.Text)
+    End Sub
+
+    <Test>
     Public Sub LaSceltaNonModaleVieneRilettaAllaRiapertura()
         Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
         frm.tlbNoModal.PerformClick()
