@@ -119,7 +119,8 @@ Public Class CLE__MENU
         End If
         If Not DittaHaModuli(strNuova, nModuli, nModuliExt, nModuliSup, nModuliSupExt, nModuliPtn, nModuliPtnExt) Then
             App.MsgBoxErr("La ditta '" & strNuova & "' non esiste o non ha i moduli del programma " & strProg)
-            Return If(bPrimaAttivazione, "", strDitta)
+            If bPrimaAttivazione Then Return ""
+            strNuova = strDitta
         End If
         bAnagenseSi = (ModuloDitta(strNuova, "tb_moduliext") And MODULO_ANAGEN) <> 0
         bCRMseSi = (ModuloDitta(strNuova, "tb_modulisup") And MODULO_CRM) <> 0

@@ -26,6 +26,15 @@ Public Class FiltriTests
     End Sub
 
     <Test>
+    Public Sub UnaDittaInesistenteChiudeIlProgramma()
+        Dim frm As FRMCGPART = CType(oMenu.CreaChild("SytaVan", "FRMCGPART", "NOPE", Nothing, ""), FRMCGPART)
+        frm.Show()
+        Attendi()
+        StringAssert.StartsWith("La ditta 'NOPE' non esiste", oApp.Messaggi(0))
+        Assert.IsTrue(frm.IsDisposed OrElse Not frm.Visible)
+    End Sub
+
+    <Test>
     Public Sub ApreIlProgrammaAPaginaUnica()
         Dim frm As FRMCGPART_F = Apri(Of FRMCGPART_F)()
         StringAssert.EndsWith("Ditta: DEMO", frm.Text)
