@@ -54,9 +54,35 @@ Public Class FRM__CHIL
         MyBase.OnKeyDown(e)
         If e.KeyCode <> Keys.F1 OrElse e.Handled OrElse oApp Is Nothing Then Return
         e.Handled = True
+        MostraGuida()
+    End Sub
+
+    Private Sub MostraGuida()
         Dim strFile As String = IO.Path.Combine(IO.Path.Combine(oApp.Dir, "Help"), Name & ".txt")
         NTSBigBox(If(IO.File.Exists(strFile), IO.File.ReadAllText(strFile), "Guida non disponibile per " & Name), "Guida - " & Text, 0, True, True, False)
     End Sub
+
+    Private nTastoRilasciato As Integer = -1
+
+    ''' <summary>Under Mono, SendKeys sends {F1} (the "Guida" button) as the key whose keysym has F1's code,
+    ''' the letter p, and delivers its character after the key is released, which typing never does:
+    ''' that character is taken as the F1 it stands for.</summary>
+    Protected Overrides Function ProcessKeyPreview(ByRef m As Message) As Boolean
+        Const WM_KEYDOWN As Integer = &H100, WM_KEYUP As Integer = &H101, WM_CHAR As Integer = &H102
+        Select Case m.Msg
+            Case WM_KEYDOWN
+                nTastoRilasciato = -1
+            Case WM_KEYUP
+                nTastoRilasciato = m.WParam.ToInt32
+            Case WM_CHAR
+                If m.WParam.ToInt32 = Keys.F1 AndAlso nTastoRilasciato = Keys.P AndAlso oApp IsNot Nothing Then
+                    nTastoRilasciato = -1
+                    MostraGuida()
+                    Return True
+                End If
+        End Select
+        Return MyBase.ProcessKeyPreview(m)
+    End Function
 
     ''' <summary>Shows what the entity reports: its message, as an error when TipoEvento says so.</summary>
     Public Overridable Sub GestisciEventiEntity(ByVal sender As Object, ByRef e As NTSEventArgs)

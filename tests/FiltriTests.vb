@@ -137,4 +137,20 @@ Public Class FiltriTests
         Attendi(500)
         StringAssert.StartsWith("VISUALIZZA/STAMPA PARTITARI", strTesto)
     End Sub
+
+    <Test>
+    Public Sub GuidaMostraLaPaginaSenzaScrivereNelCampo()
+        Dim frm As FRMCGPART_F = Apri(Of FRMCGPART_F)()
+        Seleziona(frm.edDescr)
+        Dim strTesto As String = ""
+        QuandoAperta(Of Form)(Sub(f) strTesto = f.Controls(0).Text, "NTSBigBox")
+        frm.tlbGuida.PerformClick()
+        Attendi(500)
+        StringAssert.StartsWith("VISUALIZZA/STAMPA PARTITARI (pagina unica)", strTesto)
+        Assert.AreEqual("", frm.edDescr.Text)
+        Seleziona(frm.edDescr)
+        Process.Start("xdotool", "type --delay 50 pappa").WaitForExit()
+        Attendi()
+        Assert.AreEqual("pappa", frm.edDescr.Text)
+    End Sub
 End Class
