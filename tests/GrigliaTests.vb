@@ -259,4 +259,18 @@ Public Class GrigliaTests
                            Assert.AreEqual(850D, t.Rows(0)!pn_dare)
                        End Sub)
     End Sub
+
+    <Test>
+    Public Sub IContiConSoloSaldoInizialeSiVedonoSeRichiesti()
+        Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
+        frm.cbEscomp.SelectedValue = "C"
+        frm.ckContiConSaldoPrec.Checked = True
+        InGriglia(frm, Sub(g)
+                           Assert.AreEqual("Conto 1 / 9", g.lbContocount.Text)
+                           g.tlbUltimo.PerformClick()
+                           StringAssert.Contains("3005 - Fondo rischi", g.lbConto.Text)
+                           Assert.AreEqual(0, g.dsPngr.Tables("PRINOT").Rows.Count)
+                           Assert.AreEqual(-500D, CLN__STD.NTSCDec(g.edSaldo.Text))
+                       End Sub)
+    End Sub
 End Class
