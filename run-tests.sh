@@ -25,6 +25,7 @@ PGPASSWORD=sytavan psql -q -v ON_ERROR_STOP=1 -h localhost -U sytavan sytavan -f
 
 # Two printers for the prints: PDF (the default) and Ufficio, both writing PDF files.
 service cups start >/dev/null
+for i in $(seq 40); do lpstat -r >/dev/null 2>&1 && break; sleep 0.5; done
 ppd=$(lpinfo -m | grep -m1 -i 'CUPS-PDF' | cut -d' ' -f1)
 for p in PDF Ufficio; do
   lpstat -p "$p" >/dev/null 2>&1 || lpadmin -p "$p" -v cups-pdf:/ -E -m "$ppd" 2>/dev/null
