@@ -11,13 +11,6 @@ Public Class NTSCheckBox
         NTSCheckValue = strCheckValue
         NTSUnCheckValue = strUnCheckValue
     End Sub
-
-    ''' <summary>The value the field stands for: NTSCheckValue or NTSUnCheckValue.</summary>
-    Public ReadOnly Property NTSValue As String
-        Get
-            Return If(Checked, NTSCheckValue, NTSUnCheckValue)
-        End Get
-    End Property
 End Class
 
 ''' <summary>An option of a group: ticking it clears the other options of its container.</summary>

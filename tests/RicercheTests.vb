@@ -102,7 +102,7 @@ Public Class RicercheTests
         InGriglia(frm, Sub(g) Assert.AreEqual("Conto 1 / 2", g.lbContocount.Text))
         oApp.Risposte.Enqueue(DialogResult.No)
         frm.tlbStampa.PerformClick()
-        StringAssert.EndsWith(" AND {ANAGRA.an_tipo} = ""C"" AND {PRINOT.pn_importo} > 700", IO.File.ReadAllLines(PrintEngine.LastOutput).Last)
+        StringAssert.EndsWith(" AND {ANAGRA.an_tipo} = ""C"" AND {PRINOT.pn_importo} > 700", IO.File.ReadAllLines(IO.Directory.GetFiles(oApp.PrintDir).Max()).Last)
         frm.ceFiltriExt.grFilt.CurrentCell = frm.ceFiltriExt.grFilt.Rows(r).Cells(2)
         Seleziona(frm.ceFiltriExt.grFilt)
         Assert.Contains("F", Scegli("S", Sub() frm.tlbZoom.PerformClick()))

@@ -112,12 +112,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End Set
         End Property
 
-        Public ReadOnly Property RowCount As Integer
-            Get
-                Return If(_grid Is Nothing, 0, Table.Rows.Count)
-            End Get
-        End Property
-
         Public Property FocusedRowHandle As Integer
             Get
                 Return If(_grid Is Nothing OrElse Table.CurrentCell Is Nothing, -1, Table.CurrentCell.RowIndex)

@@ -16,9 +16,6 @@ Public Class PrintEngine
     Private Shared ReadOnly Jobs As New Dictionary(Of Integer, Job)
     Private Shared nNext As Integer = 0
 
-    ''' <summary>The path of the last job recorded.</summary>
-    Public Shared LastOutput As String = ""
-
     Public Shared Function OpenJob(ByVal strReport As String, ByVal strOutputDir As String, ByVal strTitle As String, ByVal nDestination As Integer) As Integer
         nNext += 1
         Jobs(nNext) = New Job With {.Report = strReport, .OutputDir = strOutputDir, .Title = strTitle, .Destination = nDestination}
@@ -56,7 +53,6 @@ Public Class PrintEngine
         IO.Directory.CreateDirectory(j.OutputDir)
         Dim strFile As String = IO.Path.Combine(j.OutputDir, Now.ToString("yyyyMMdd_HHmmss_fff") & "_" & nJob & ".txt")
         IO.File.WriteAllText(strFile, sb.ToString)
-        LastOutput = strFile
         If j.Destination = 0 Then
             Dim frm As New Form With {.Text = j.Title, .Width = 700, .Height = 500, .Name = "PrintEngineWindow"}
             frm.Controls.Add(New TextBox With {.Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Both, .Dock = DockStyle.Fill, .Text = sb.ToString})
