@@ -262,6 +262,8 @@ Public Class CLECGPART
             "(SELECT c.an_descr1 FROM anagra c WHERE c.codditt = prinot.codditt AND c.an_conto = prinot.pn_controp) AS xx_controp, " &
             "(SELECT v.tb_desvalu FROM tabvalu v WHERE v.tb_codvalu = prinot.pn_codvalu) AS xx_codvalu, tabcauc.tb_descauc AS pn_descauc, " &
             "CAST(0 AS numeric(18,2)) AS xx_saldo, CAST(0 AS numeric(18,2)) AS xx_saldov"
+        ' The rows shown are cleared before they are read again: the grid leaves (and saves) its edited row first.
+        If ds IsNot Nothing AndAlso ds.Tables.Contains("PRINOT") Then ds.Tables("PRINOT").Clear()
         Dim strCond As String = strWhereSel & If(lConto = -1, "", " AND prinot.pn_conto = @x0")
         If bAccorpa Then strCond &= " AND prinot.instid = @x1"
         Dim dtt As DataTable = RigheDi(If(bAccorpa, "ttprinotx", "prinot"), strSel, strCond, "ORDER BY prinot.pn_conto, prinot.pn_datreg, prinot.pn_numreg, prinot.pn_riga", New Object() {lConto, lIITTprinotx})
@@ -292,7 +294,6 @@ Public Class CLECGPART
         If ds Is Nothing Then ds = New DataSet
         If ds.Tables.Contains("PRINOT") Then
             Dim t As DataTable = ds.Tables("PRINOT")
-            t.Clear()
             If t.Columns.Count = 0 Then t.Merge(dtt) Else t.Load(dtt.CreateDataReader)
             For Each c As DataColumn In t.Columns
                 c.ReadOnly = dtt.Columns(c.ColumnName).ReadOnly

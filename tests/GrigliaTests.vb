@@ -2,9 +2,14 @@
 Public Class GrigliaTests
     Inherits ProgramTest
 
+    ''' <summary>The table the grid shows its rows in.</summary>
+    Private Shared Function Tabella(ByVal g As FRMCGGRPA) As DataGridView
+        Return CType(GetType(DevExpress.XtraGrid.GridControl).GetField("Table", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(g.grPngr), DataGridView)
+    End Function
+
     ''' <summary>Clicks the cell of the grid, as the user does.</summary>
     Private Shared Sub Clic(ByVal g As FRMCGGRPA, ByVal strColonna As String, ByVal nRiga As Integer)
-        Dim dgv As DataGridView = CType(GetType(DevExpress.XtraGrid.GridControl).GetField("Table", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(g.grPngr), DataGridView)
+        Dim dgv As DataGridView = Tabella(g)
         Dim r As Drawing.Rectangle = dgv.GetCellDisplayRectangle(dgv.Columns(strColonna).Index, nRiga, False)
         Dim p As Drawing.Point = dgv.PointToScreen(New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2))
         g.Activate()
@@ -161,6 +166,32 @@ Public Class GrigliaTests
                            Assert.AreEqual(0D, CLN__STD.NTSCDec(g.edSaldospunte.Text))
                        End Sub)
         Assert.AreEqual("S", Valore("SELECT pn_spunta FROM prinot WHERE codditt = 'DEMO' AND pn_numreg = 1 AND pn_conto = 1001 AND pn_escomp = 2025"))
+    End Sub
+
+    <Test>
+    Public Sub LaSpuntaSiSalvaLasciandoLaRiga()
+        Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
+        frm.cbEscomp.SelectedValue = "C"
+        InGriglia(frm, Sub(g)
+                           Clic(g, "pn_spunta", 0)
+                           Clic(g, "pn_numreg", 1)
+                           Assert.AreEqual("S", Valore("SELECT pn_spunta FROM prinot WHERE codditt = 'DEMO' AND pn_numreg = 1 AND pn_conto = 1001 AND pn_escomp = 2026"))
+                       End Sub)
+    End Sub
+
+    <Test>
+    Public Sub UnaSpuntaInSospesoSiSalvaPrimaCheLaGrigliaSiRicarichi()
+        Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
+        frm.cbEscomp.SelectedValue = "C"
+        InGriglia(frm, Sub(g)
+                           Clic(g, "pn_spunta", 0)
+                           QuandoAperta(Of BSCGPRIN.CLSCGPRIN)(Sub(p)
+                                                              End Sub)
+                           g.tlbApri.PerformClick()
+                           Assert.AreEqual("S", Valore("SELECT pn_spunta FROM prinot WHERE codditt = 'DEMO' AND pn_numreg = 1 AND pn_conto = 1001 AND pn_escomp = 2026"))
+                           Assert.AreEqual(3, Tabella(g).Rows.Count)
+                           Assert.AreEqual("S", g.grvPngr.GetDataRow(0)!pn_spunta)
+                       End Sub)
     End Sub
 
     <Test>

@@ -70,7 +70,7 @@ End Namespace
 Namespace DevExpress.XtraGrid.Views.Grid
 
     ''' <summary>The rows and columns of a grid control: builds its columns, keeps the focused row and
-    ''' raises FocusedRowChanged, and BeforeLeaveRow (cancellable) before the focus leaves a row.</summary>
+    ''' raises FocusedRowChanged, and BeforeLeaveRow (cancellable) when the focus leaves a row.</summary>
     Public Class GridView
         Inherits Component
 
@@ -82,6 +82,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Private _focused As Integer = -1
         Private _enabled As Boolean = True
         Private _built As Boolean
+        Private _table As DataTable
 
         Public Property GridControl As GridControl
             Get
@@ -90,8 +91,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Set(ByVal value As GridControl)
                 _grid = value
                 AddHandler value.Table.CurrentCellChanged, AddressOf CurrentCellChanged
-                AddHandler value.Table.RowValidating, AddressOf RowValidating
-                AddHandler value.Table.DataBindingComplete, Sub() CurrentCellChanged(Nothing, EventArgs.Empty)
+                AddHandler value.Table.DataBindingComplete, AddressOf DataBindingComplete
             End Set
         End Property
 
@@ -196,9 +196,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Public Sub RefreshColumns()
             If _grid Is Nothing Then Return
             If Not _built Then PopulateColumns()
-            Dim dt As DataTable = TryCast(Table.DataSource, DataTable)
-            Dim bs As BindingSource = TryCast(Table.DataSource, BindingSource)
-            If bs IsNot Nothing Then dt = TryCast(bs.DataSource, DataTable)
+            Dim dt As DataTable = BoundTable()
             For Each c As DataGridViewColumn In Table.Columns
                 Dim gc As GridColumn = CType(c.Tag, GridColumn)
                 Dim bReadOnlyField As Boolean = dt IsNot Nothing AndAlso dt.Columns.Contains(gc.FieldName) AndAlso dt.Columns(gc.FieldName).ReadOnly
@@ -208,19 +206,48 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Next
         End Sub
 
+        ''' <summary>A row change raises BeforeLeaveRow for the row left (Mono's DataGridView raises no
+        ''' RowValidating then): when it is not allowed the focus goes back to that row, else FocusedRowChanged.</summary>
         Private Sub CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs)
             Dim now As Integer = FocusedRowHandle
             If now = _focused Then Return
             Dim prev As Integer = _focused
+            If prev >= 0 AndAlso sender IsNot Nothing Then
+                Dim ra As New RowAllowEventArgs(prev)
+                RaiseEvent BeforeLeaveRow(Me, ra)
+                If Not ra.Allow Then
+                    Table.BeginInvoke(New MethodInvoker(Sub() SelectRow(prev)))
+                    Return
+                End If
+            End If
             _focused = now
             RaiseEvent FocusedRowChanged(Me, New FocusedRowChangedEventArgs(prev, now))
         End Sub
 
-        Private Sub RowValidating(ByVal sender As Object, ByVal e As DataGridViewCellCancelEventArgs)
-            Dim ra As New RowAllowEventArgs(e.RowIndex)
-            RaiseEvent BeforeLeaveRow(Me, ra)
-            e.Cancel = Not ra.Allow
+        ''' <summary>A new list of rows: the focused row is read again, and the table shown is watched so that
+        ''' its focused row is left (BeforeLeaveRow) before the table is cleared.</summary>
+        Private Sub DataBindingComplete(ByVal sender As Object, ByVal e As EventArgs)
+            Dim dt As DataTable = BoundTable()
+            If dt IsNot _table Then
+                If _table IsNot Nothing Then RemoveHandler _table.TableClearing, AddressOf TableClearing
+                _table = dt
+                If dt IsNot Nothing Then AddHandler dt.TableClearing, AddressOf TableClearing
+            End If
+            CurrentCellChanged(Nothing, EventArgs.Empty)
         End Sub
+
+        Private Sub TableClearing(ByVal sender As Object, ByVal e As DataTableClearEventArgs)
+            Dim nRow As Integer = FocusedRowHandle
+            If nRow < 0 Then Return
+            CloseEditor()
+            RaiseEvent BeforeLeaveRow(Me, New RowAllowEventArgs(nRow))
+        End Sub
+
+        ''' <summary>The DataTable the grid shows, directly or through a BindingSource.</summary>
+        Private Function BoundTable() As DataTable
+            Dim bs As BindingSource = TryCast(Table.DataSource, BindingSource)
+            Return TryCast(If(bs Is Nothing, Table.DataSource, bs.DataSource), DataTable)
+        End Function
     End Class
 
 End Namespace
