@@ -21,6 +21,7 @@ Public Class FRM__CHIL
     ''' <summary>True while the ActivatedFirst handlers run.</summary>
     Public bInActivatedFirst As Boolean = False
     Private bActivatedDone As Boolean = False
+    Private bChiudiDopo As Boolean = False
 
     Public Sub New()
         NTSZOOM = New CLE__ZOOM(Me)
@@ -47,6 +48,17 @@ Public Class FRM__CHIL
         Finally
             bInActivatedFirst = False
         End Try
+        If bChiudiDopo Then Close()
+    End Sub
+
+    ''' <summary>A close asked for while the ActivatedFirst handlers run waits until they have returned.</summary>
+    Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+        If bInActivatedFirst Then
+            bChiudiDopo = True
+            e.Cancel = True
+            Return
+        End If
+        MyBase.OnFormClosing(e)
     End Sub
 
     ''' <summary>F1: the help page of the form, src/Help/(form name).txt.</summary>
@@ -84,9 +96,10 @@ Public Class FRM__CHIL
         Return MyBase.ProcessKeyPreview(m)
     End Function
 
-    ''' <summary>Shows what the entity reports: its message, as an error when TipoEvento says so.</summary>
+    ''' <summary>Shows what the entity reports: its message, as an error when TipoEvento says so;
+    ''' nothing once the form is to close.</summary>
     Public Overridable Sub GestisciEventiEntity(ByVal sender As Object, ByRef e As NTSEventArgs)
-        If Not IsMyThrowRemoteEvent() OrElse e.Message = "" Then Return
+        If bChiudiDopo OrElse Not IsMyThrowRemoteEvent() OrElse e.Message = "" Then Return
         If e.TipoEvento.StartsWith("ERR") Then
             oApp.MsgBoxErr(e.Message)
         Else

@@ -93,12 +93,12 @@ Public Class AltriProgrammiTests
     Public Sub LaChiamataSenzaRichiestaFiltriApreSubitoLaGriglia()
         Dim strParam As String = "C" & Space(59) & "000001002 000001002 0"
         Dim strConto As String = ""
-        oApp.Risposte.Enqueue(DialogResult.No)
         QuandoAperta(Of FRMCGGRPA)(Sub(g) strConto = g.lbConto.Text)
         Dim frm As FRMCGPART = CType(oMenu.CreaChild("SytaVan", "FRMCGPART", "DEMO", New CLE__CLDP With {.strParam = strParam, .strNomProg = "BSCGPART"}, ""), FRMCGPART)
         frm.Show()
         Attendi(800)
         StringAssert.Contains("1002 - Cliente Beta USA", strConto)
-        Assert.IsTrue(frm.IsDisposed OrElse Not frm.Visible)
+        Assert.IsTrue(frm.IsDisposed)
+        Assert.IsEmpty(oApp.Messaggi)
     End Sub
 End Class

@@ -31,7 +31,8 @@ Public Class FiltriTests
         frm.Show()
         Attendi()
         StringAssert.StartsWith("La ditta 'NOPE' non esiste", oApp.Messaggi(0))
-        Assert.IsTrue(frm.IsDisposed OrElse Not frm.Visible)
+        Assert.AreEqual(1, oApp.Messaggi.Count, String.Join(" / ", oApp.Messaggi.ToArray))
+        Assert.IsTrue(frm.IsDisposed)
     End Sub
 
     <Test>
