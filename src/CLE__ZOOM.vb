@@ -53,8 +53,8 @@ Public Class CLE__ZOOM
     End Sub
 End Class
 
-''' <summary>The lookup window: the rows, a filter on the description, OK and Cancel; with
-''' bMulti a tick column chooses several rows.</summary>
+''' <summary>The lookup window: the rows (read-only), a filter on the description, OK and Cancel
+''' (Escape); it opens on the row of the current code; with bMulti a tick column chooses several rows.</summary>
 Public Class FRM__ZOOM
     Inherits Form
 
@@ -62,15 +62,22 @@ Public Class FRM__ZOOM
     Public ReadOnly edFiltro As New TextBox With {.Dock = DockStyle.Top}
     Public ReadOnly cbTipo As New ComboBox With {.Dock = DockStyle.Top, .DropDownStyle = ComboBoxStyle.DropDownList}
     Public ReadOnly cmdOk As New Button With {.Text = "OK", .DialogResult = DialogResult.OK, .Dock = DockStyle.Bottom}
+    Public ReadOnly cmdAnnulla As New Button With {.Text = "Annulla", .DialogResult = DialogResult.Cancel, .Dock = DockStyle.Bottom}
     Public strScelta As String = ""
     Private ReadOnly dv As DataView
     Private ReadOnly bMulti As Boolean
+    Private ReadOnly strCorrente As String
 
     Public Sub New(ByVal dtt As DataTable, ByVal bMultiSel As Boolean, ByVal oPar As CLE__PATB, ByVal strIn As String)
         bMulti = bMultiSel
+        strCorrente = strIn.Trim
         Width = 500 : Height = 400
         StartPosition = FormStartPosition.CenterParent
         AcceptButton = cmdOk
+        CancelButton = cmdAnnulla
+        For Each c As DataColumn In dtt.Columns
+            c.ReadOnly = True
+        Next
         If bMulti Then
             dtt.Columns.Add("scelta", GetType(Boolean)).SetOrdinal(0)
             Dim codici As New List(Of String)(strIn.Split(","c))
@@ -90,14 +97,20 @@ Public Class FRM__ZOOM
             Controls.Add(cbTipo)
         End If
         Controls.Add(cmdOk)
+        Controls.Add(cmdAnnulla)
         edFiltro.Text = If(oPar Is Nothing, "", oPar.strFiltro)
         AddHandler edFiltro.TextChanged, Sub() Filtra()
         AddHandler grZoom.CellDoubleClick, Sub()
                                                DialogResult = DialogResult.OK
                                            End Sub
         Filtra()
+    End Sub
+
+    ''' <summary>Once the list has its rows, the row of the current code is the one in focus.</summary>
+    Protected Overrides Sub OnShown(ByVal e As EventArgs)
+        MyBase.OnShown(e)
         For Each r As DataGridViewRow In grZoom.Rows
-            If CLN__STD.NTSCStr(CType(r.DataBoundItem, DataRowView)!codice).Trim = strIn.Trim Then r.Selected = True : grZoom.CurrentCell = r.Cells(0)
+            If CLN__STD.NTSCStr(CType(r.DataBoundItem, DataRowView)!codice).Trim = strCorrente Then r.Selected = True : grZoom.CurrentCell = r.Cells(0)
         Next
     End Sub
 

@@ -1,6 +1,6 @@
 ''' <summary>The text field of the forms: a caption for messages, the table or zoom its F5 lookup
 ''' opens, the value it held before the current edit (OldEditValue), and the NTSZoomGest event that
-''' its button raises with TipoEvento "OPEN".</summary>
+''' its button raises with TipoEvento "OPEN" (the field's standard lookup when no handler takes it).</summary>
 Public Class NTSTextBox
     Inherits DevExpress.XtraEditors.ButtonEdit
 
@@ -22,7 +22,11 @@ Public Class NTSTextBox
     Public ReadOnly NTSAutocompletamento As New ContextMenuStrip
 
     Public Sub New()
-        AddHandler ButtonClick, Sub() RaiseZoomGest("OPEN")
+        AddHandler ButtonClick, Sub()
+                                    If RaiseZoomGest("OPEN") OrElse Not TypeOf FindForm() Is FRM__CHIL Then Return
+                                    Focus()
+                                    CType(FindForm(), FRM__CHIL).NTSCallStandardZoom()
+                                End Sub
         AddHandler Box.TextChanged, AddressOf Autocompleta
     End Sub
 

@@ -42,6 +42,30 @@ Public Class RicercheTests
     End Sub
 
     <Test>
+    Public Sub LaRicercaSiApreSulValoreCorrente()
+        Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
+        frm.tsPart.SelectedTabPageIndex = 1
+        Digita(frm.edValuta, "200")
+        Seleziona(frm.edValuta)
+        QuandoAperta(Of FRM__ZOOM)(Sub(z)
+                                       Attendi()
+                                       z.cmdOk.PerformClick()
+                                   End Sub)
+        frm.tlbZoom.PerformClick()
+        Attendi()
+        Assert.AreEqual("200", frm.edValuta.Text)
+    End Sub
+
+    <Test>
+    Public Sub IlBottoneDiUnCampoSenzaGestoreApreLaSuaRicerca()
+        Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
+        frm.tsPart.SelectedTabPageIndex = 1
+        Dim codici As List(Of String) = Scegli("200", Sub() frm.edValuta.PerformButtonClick(frm.edValuta.Properties.Buttons(0)))
+        Assert.AreEqual(New String() {"100", "200"}, codici.ToArray)
+        Assert.AreEqual("200", frm.edValuta.Text)
+    End Sub
+
+    <Test>
     Public Sub LaDescrizioneDigitataProponeIContiDelTipoScelto()
         Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
         frm.cbTipoconto.SelectedValue = "C"
