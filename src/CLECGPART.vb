@@ -398,10 +398,9 @@ Public Class CLECGPART
 #End Region
 
 #Region "Log"
-    ''' <summary>BSCGPART.log in the program folder: START opens it (anew unless appending) and zeroes
-    ''' nCountLog, STOP closes it.</summary>
+    ''' <summary>BSCGPART.log in the program folder: START opens it for the run (anew unless appending)
+    ''' and zeroes nCountLog; STOP ends a company's part, the log staying open for the next company.</summary>
     Public Function LogWrite(ByVal strAzione As String, Optional ByVal bAppend As Boolean = False) As Boolean
-        strLogFile = ""
         If strAzione = "START" Then
             strLogFile = IO.Path.Combine(oApp.Dir, "BSCGPART.log")
             If Not bAppend Then IO.File.WriteAllText(strLogFile, "")

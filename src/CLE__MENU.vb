@@ -13,6 +13,8 @@ Public Class CLE__MENU
     ''' <summary>The printer chosen with ReportImposta ("" the default one) and the one last used.</summary>
     Public strStampante As String = ""
     Private strUltimaStampante As String = ""
+    ''' <summary>The destination of the reports last opened (1 printer, 0 window).</summary>
+    Private nDestinazione As Integer = 1
 
     Public Sub New(ByVal oApp As CLE__APP)
         App = oApp
@@ -162,6 +164,7 @@ Public Class CLE__MENU
             reports.Add(CLN__STD.NTSCStr(dr!value))
         Next
         If reports.Count = 0 Then reports.Add(strReport)
+        nDestinazione = nDestin
         Dim x(2, reports.Count) As Object
         For j As Integer = 1 To reports.Count
             Dim h As Integer = PrintEngine.OpenJob(IO.Path.Combine(IO.Path.Combine(App.Dir, "Rpt"), reports(j - 1)), App.PrintDir, strTitolo & " - Ditta: " & strDitta, nDestin)
@@ -181,17 +184,27 @@ Public Class CLE__MENU
     End Function
 
     ''' <summary>Runs the job on the printer chosen with ReportImposta, or on the last one used when
-    ''' ReportUseLastPrinter; 1 when done.</summary>
+    ''' ReportUseLastPrinter; with ReportSetprinter a job for the printer first asks which one, that
+    ''' printer proposed (kept on cancel). 1 when done.</summary>
     Public Function ReportPEVai(ByVal nJob As Integer) As Integer
         Dim strPrinter As String = If(ReportUseLastPrinter AndAlso strUltimaStampante <> "", strUltimaStampante, strStampante)
         If strPrinter = "" Then strPrinter = New Drawing.Printing.PrinterSettings().PrinterName
+        If ReportSetprinter AndAlso nDestinazione = 1 Then
+            Dim strScelta As String = ScegliStampante(strPrinter)
+            If strScelta <> "" Then strPrinter = strScelta
+        End If
         strUltimaStampante = strPrinter
         Return If(PrintEngine.Start(nJob, strPrinter) <> "", 1, 0)
     End Function
 
-    ''' <summary>"Imposta stampante": a chooser of the installed printers, the one the next prints use
-    ''' preselected; the choice stays on cancel.</summary>
+    ''' <summary>"Imposta stampante": the printer the next prints use; the choice stays on cancel.</summary>
     Public Sub ReportImposta(ByVal frm As Object)
+        Dim strScelta As String = ScegliStampante(If(strStampante <> "", strStampante, New Drawing.Printing.PrinterSettings().PrinterName))
+        If strScelta <> "" Then strStampante = strScelta
+    End Sub
+
+    ''' <summary>A chooser of the installed printers, strProposta preselected; "" on cancel.</summary>
+    Private Function ScegliStampante(ByVal strProposta As String) As String
         Dim dtt As New DataTable
         dtt.Columns.Add("codice", GetType(String))
         dtt.Columns.Add("descrizione", GetType(String))
@@ -199,11 +212,12 @@ Public Class CLE__MENU
         For Each strNome As String In Drawing.Printing.PrinterSettings.InstalledPrinters
             dtt.Rows.Add(strNome, If(strNome = strPredefinita, "predefinita", ""))
         Next
-        Using f As New FRM__ZOOM(dtt, False, Nothing, If(strStampante <> "", strStampante, strPredefinita))
+        Using f As New FRM__ZOOM(dtt, False, Nothing, strProposta)
             f.Text = "Imposta stampante"
-            If f.ShowDialog() = DialogResult.OK AndAlso f.strScelta <> "" Then strStampante = f.strScelta
+            If f.ShowDialog() = DialogResult.OK Then Return f.strScelta
         End Using
-    End Sub
+        Return ""
+    End Function
 #End Region
 
 #Region "Child programs"

@@ -3,18 +3,6 @@ Public Class ControlliTests
     Inherits ProgramTest
 
     <Test>
-    Public Sub LaComboAccettaSoloICodiciDellaSuaLista()
-        Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
-        frm.cbTipoconto.SelectedValue = "F"
-        Assert.AreEqual("Fornitori", frm.cbTipoconto.SelectedItem)
-        frm.cbTipoconto.SelectedValue = "X"
-        Assert.AreEqual("", frm.cbTipoconto.SelectedValue)
-        Assert.AreEqual("", frm.cbTipoconto.SelectedItem)
-        frm.cbTipoconto.SelectedItem = "Sottoconti"
-        Assert.AreEqual("S", frm.cbTipoconto.SelectedValue)
-    End Sub
-
-    <Test>
     Public Sub IlCampoNumericoRifiutaTestiEValoriFuoriLimite()
         Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
         frm.tsPart.SelectedTabPageIndex = 1

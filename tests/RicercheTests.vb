@@ -2,21 +2,6 @@
 Public Class RicercheTests
     Inherits ProgramTest
 
-    ''' <summary>In the next lookup that opens: the codes it lists, then picks strCodice (Nothing: cancel).</summary>
-    Private Function Scegli(ByVal strCodice As String, ByVal azione As Action) As List(Of String)
-        Dim codici As New List(Of String)
-        QuandoAperta(Of FRM__ZOOM)(Sub(z)
-                                       For Each r As DataGridViewRow In z.grZoom.Rows
-                                           codici.Add(r.Cells("codice").Value.ToString)
-                                           If r.Cells("codice").Value.ToString = strCodice Then z.grZoom.CurrentCell = r.Cells("codice")
-                                       Next
-                                       z.DialogResult = If(strCodice Is Nothing, DialogResult.Cancel, DialogResult.OK)
-                                   End Sub)
-        azione()
-        Attendi()
-        Return codici
-    End Function
-
     <Test>
     Public Sub ZoomSulContoProponeISottocontiEScriveIlCodiceScelto()
         Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
@@ -125,7 +110,7 @@ Public Class RicercheTests
         Assert.AreEqual("anagra.an_tipo = 'C' AND prinot.pn_importo > 700", frm.ceFiltriExt.GeneraQuerySQL)
         InGriglia(frm, Sub(g) Assert.AreEqual("Conto 1 / 2", g.lbContocount.Text))
         oApp.Risposte.Enqueue(DialogResult.No)
-        frm.tlbStampa.PerformClick()
+        Scegli("", Sub() frm.tlbStampa.PerformClick())
         StringAssert.EndsWith(" AND {ANAGRA.an_tipo} = ""C"" AND {PRINOT.pn_importo} > 700", IO.File.ReadAllLines(IO.Directory.GetFiles(oApp.PrintDir).Max()).Last)
         frm.ceFiltriExt.grFilt.CurrentCell = frm.ceFiltriExt.grFilt.Rows(r).Cells(2)
         Seleziona(frm.ceFiltriExt.grFilt)

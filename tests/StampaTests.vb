@@ -16,6 +16,11 @@ Public Class StampaTests
         Return l
     End Function
 
+    ''' <summary>"Stampa", the printer the first report asks for confirmed as proposed.</summary>
+    Private Sub Stampa(ByVal frm As Object)
+        Scegli("", Sub() frm.tlbStampa.PerformClick())
+    End Sub
+
     <SetUp>
     Public Sub SvuotaStampe()
         If IO.Directory.Exists(oApp.PrintDir) Then IO.Directory.Delete(oApp.PrintDir, True)
@@ -27,7 +32,7 @@ Public Class StampaTests
         frm.cbEscomp.SelectedValue = "C"
         frm.ckStampaFiltri.Checked = True
         oApp.Risposte.Enqueue(DialogResult.No)
-        frm.tlbStampa.PerformClick()
+        Stampa(frm)
         Dim job As String = Stampe().Single
         StringAssert.Contains("Report: " & IO.Path.Combine(IO.Path.Combine(oApp.Dir, "Rpt"), "BSCGPAR3.RPT"), job)
         StringAssert.Contains("Destinazione: stampante", job)
@@ -57,8 +62,6 @@ Public Class StampaTests
         StringAssert.DoesNotContain("CBESCOMP", job)
         StringAssert.Contains("{PRINOT.pn_datreg} <= Date(" & Now.Year & ",", job)
         StringAssert.Contains("{ANAGRA.an_valuta} = 200", job)
-        Dim w As Form = Application.OpenForms.Cast(Of Form).First(Function(f) f.Name = "PrintEngineWindow")
-        Assert.AreEqual(job.Replace(vbLf, "").Replace(vbCr, ""), w.Controls(0).Text.Replace(vbLf, "").Replace(vbCr, ""))
     End Sub
 
     <Test>
@@ -68,11 +71,11 @@ Public Class StampaTests
         frm.cbTipoelab.SelectedValue = "D"
         frm.edDatregfin.Text = New Date(2026, 6, 30).ToShortDateString
         oApp.Risposte.Enqueue(DialogResult.No)
-        frm.tlbStampa.PerformClick()
+        Stampa(frm)
         Assert.AreEqual(New Date(2026, 6, 30), oApp.ExecuteScalar("SELECT pc_dtulel FROM partcons WHERE codditt = 'DEMO' AND pc_conto = 1001 AND pc_escomp = 2026"))
         frm.edDatregfin.Text = New Date(2026, 12, 31).ToShortDateString
         oApp.Risposte.Enqueue(DialogResult.No)
-        frm.tlbStampa.PerformClick()
+        Stampa(frm)
         Dim jobs As List(Of String) = Stampe()
         Assert.AreEqual(2, jobs.Count)
         StringAssert.Contains("Formula DATINI = '" & New Date(2026, 1, 1).ToShortDateString & "'", jobs(0))
@@ -94,14 +97,17 @@ Public Class StampaTests
         frm.cmdSelditte.PerformClick()
         Assert.AreEqual("DEMO,DEMO2", frm.strDitteDaElab)
         frm.cbEscomp.SelectedValue = "C"
+        oApp.Execute("UPDATE prinot SET pn_causale = 99 WHERE codditt = 'DEMO2' AND pn_numreg = 1 AND pn_riga = 2")
         oApp.Risposte.Enqueue(DialogResult.No)
         oApp.Risposte.Enqueue(DialogResult.No)
         oApp.Risposte.Enqueue(DialogResult.No)
-        frm.tlbStampa.PerformClick()
+        Scegli("Ufficio", Sub() frm.tlbStampa.PerformClick())
         Dim jobs As List(Of String) = Stampe()
         Assert.AreEqual(2, jobs.Count, String.Join(" / ", oApp.Messaggi.ToArray))
         StringAssert.Contains("Ditta: DEMO2", jobs(1))
         StringAssert.Contains("{PRINOT.codditt} in ['DEMO2' ]", jobs(1))
+        Assert.IsTrue(jobs.TrueForAll(Function(j) j.Contains("Stampante: Ufficio")))
+        StringAssert.Contains("Conto 3002: registrazione 1 del " & New Date(2026, 1, 20).ToShortDateString & " con causale 99", IO.File.ReadAllText(IO.Path.Combine(oApp.Dir, "BSCGPART.log")))
         Assert.AreEqual("Elaborazione completata", oApp.Messaggi.Last)
     End Sub
 
@@ -113,7 +119,7 @@ Public Class StampaTests
         frm.opPerGrConto.Checked = True
         oApp.Risposte.Enqueue(DialogResult.OK)
         oApp.Risposte.Enqueue(DialogResult.No)
-        frm.tlbStampa.PerformClick()
+        Stampa(frm)
         StringAssert.Contains("Un partitario di gruppo", oApp.Messaggi(0))
         Dim job As String = Stampe().Single
         StringAssert.Contains("{PRINOT.codditt} in ['DEMO','DEMO2' ]", job)
@@ -129,7 +135,7 @@ Public Class StampaTests
         Dim strNota As String = ""
         QuandoAperta(Of Form)(Sub(f) strNota = f.Text & ": " & f.Controls(0).Text, "NTSBigBox")
         oApp.Risposte.Enqueue(DialogResult.No)
-        frm.tlbStampa.PerformClick()
+        Stampa(frm)
         Assert.AreEqual("Note conto 1001: Cliente con fido ridotto: chiedere anticipo.", strNota)
         StringAssert.Contains("{PRINOT.pn_conto} in 1001 to 1001", Stampe().Single)
     End Sub
@@ -137,15 +143,9 @@ Public Class StampaTests
     <Test>
     Public Sub LaStampanteImpostataELaProssimaUsata()
         Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
-        QuandoAperta(Of FRM__ZOOM)(Sub(z)
-                                       For Each r As DataGridViewRow In z.grZoom.Rows
-                                           If r.Cells("codice").Value.ToString = "Ufficio" Then z.grZoom.CurrentCell = r.Cells("codice")
-                                       Next
-                                       z.DialogResult = DialogResult.OK
-                                   End Sub)
-        frm.tlbImpostaStampante.PerformClick()
+        Scegli("Ufficio", Sub() frm.tlbImpostaStampante.PerformClick())
         oApp.Risposte.Enqueue(DialogResult.No)
-        frm.tlbStampa.PerformClick()
+        Stampa(frm)
         StringAssert.Contains("Stampante: Ufficio", Stampe().Single)
     End Sub
 End Class

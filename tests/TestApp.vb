@@ -103,6 +103,21 @@ Public MustInherit Class ProgramTest
         tmr.Start()
     End Sub
 
+    ''' <summary>In the next lookup that opens: the codes it lists, then picks strCodice (Nothing: cancel).</summary>
+    Protected Function Scegli(ByVal strCodice As String, ByVal azione As Action) As List(Of String)
+        Dim codici As New List(Of String)
+        QuandoAperta(Of FRM__ZOOM)(Sub(z)
+                                       For Each r As DataGridViewRow In z.grZoom.Rows
+                                           codici.Add(r.Cells("codice").Value.ToString)
+                                           If r.Cells("codice").Value.ToString = strCodice Then z.grZoom.CurrentCell = r.Cells("codice")
+                                       Next
+                                       z.DialogResult = If(strCodice Is Nothing, DialogResult.Cancel, DialogResult.OK)
+                                   End Sub)
+        azione()
+        Attendi()
+        Return codici
+    End Function
+
     ''' <summary>Opens the grid from the filter form and runs verifica on it before it closes.</summary>
     Protected Sub InGriglia(ByVal frm As Object, ByVal verifica As Action(Of FRMCGGRPA))
         Dim bAperta As Boolean = False
