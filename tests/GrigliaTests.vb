@@ -11,11 +11,7 @@ Public Class GrigliaTests
     Private Shared Sub Clic(ByVal g As FRMCGGRPA, ByVal strColonna As String, ByVal nRiga As Integer)
         Dim dgv As DataGridView = Tabella(g)
         Dim r As Drawing.Rectangle = dgv.GetCellDisplayRectangle(dgv.Columns(strColonna).Index, nRiga, False)
-        Dim p As Drawing.Point = dgv.PointToScreen(New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2))
-        g.Activate()
-        Attendi(200)
-        Process.Start("xdotool", "mousemove " & p.X & " " & p.Y & " click 1").WaitForExit()
-        Attendi(300)
+        ClicSu(dgv, New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2))
     End Sub
 
     Private Function Valore(ByVal strSql As String, ByVal ParamArray args() As Object) As Object

@@ -80,7 +80,8 @@ Public Class RicercheTests
     <Test>
     Public Sub LaSelezioneMultiplaEscludeLaGriglia()
         Dim frm As FRMCGPART = Apri(Of FRMCGPART)()
-        frm.optDittesel.Checked = True
+        ClicSu(frm.optDittesel)
+        Assert.IsFalse(frm.optDittacorrente.Checked)
         Assert.IsFalse(frm.tlbStampaGriglia.Enabled)
         frm.optDittacorrente.Checked = True
         Assert.IsTrue(frm.tlbStampaGriglia.Enabled)

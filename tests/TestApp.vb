@@ -132,6 +132,15 @@ Public MustInherit Class ProgramTest
         Assert.IsTrue(bAperta, "griglia non aperta: " & String.Join(" / ", oApp.Messaggi.ToArray))
     End Sub
 
+    ''' <summary>Clicks a point of a control (its centre when none is given) with the mouse, as the user does.</summary>
+    Protected Shared Sub ClicSu(ByVal c As Control, Optional ByVal p As Drawing.Point? = Nothing)
+        c.FindForm.Activate()
+        Attendi(200)
+        Dim s As Drawing.Point = c.PointToScreen(If(p, New Drawing.Point(c.Width \ 2, c.Height \ 2)))
+        Process.Start("xdotool", "mousemove " & s.X & " " & s.Y & " click 1").WaitForExit()
+        Attendi(300)
+    End Sub
+
     ''' <summary>Puts the focus on a control of the active form, as a click does.</summary>
     Protected Shared Sub Seleziona(ByVal c As Control)
         c.FindForm.Activate()

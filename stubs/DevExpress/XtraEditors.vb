@@ -283,6 +283,9 @@ Namespace DevExpress.XtraEditors
 
         Public Event CheckedChanged As EventHandler
         Private _box As ButtonBase = NewBox(False)
+        ''' <summary>Whether the radio option is ticked: Mono's RadioButton toggles itself on a click even
+        ''' without AutoCheck, so its own state is not the option's.</summary>
+        Private _radioChecked As Boolean
 
         Public Sub New()
             MyBase.New(New RepositoryItemCheckEdit)
@@ -292,7 +295,10 @@ Namespace DevExpress.XtraEditors
             Dim b As ButtonBase
             If radio Then
                 b = New RadioButton With {.AutoCheck = False}
-                AddHandler b.Click, Sub() Checked = True
+                AddHandler b.Click, Sub()
+                                        CType(b, RadioButton).Checked = _radioChecked
+                                        Checked = True
+                                    End Sub
             Else
                 b = New CheckBox
                 AddHandler CType(b, CheckBox).CheckedChanged, Sub() OnBoxChanged()
@@ -322,12 +328,13 @@ Namespace DevExpress.XtraEditors
 
         Public Property Checked As Boolean
             Get
-                If IsRadio Then Return CType(_box, RadioButton).Checked
+                If IsRadio Then Return _radioChecked
                 Return CType(_box, CheckBox).Checked
             End Get
             Set(ByVal value As Boolean)
                 If value = Checked Then Return
                 If IsRadio Then
+                    _radioChecked = value
                     CType(_box, RadioButton).Checked = value
                     OnBoxChanged()
                 Else
