@@ -44,7 +44,9 @@ openbox >/dev/null 2>&1 &
 
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/nunit.consolerunner/3.16.3/tools/nunit3-console.exe"
 set +e
-timeout 1500 mono "$runner" tests/bin/Debug/net48/SytaVan.Tests.dll --noresult | tee /tmp/sytavan-tests.log
+# In the console's own process: under Mono, the separate agent process at times drops the reply to
+# the runner's final Stop call (Connection closed/refused), and the run's results are lost with it.
+timeout 1500 mono "$runner" tests/bin/Debug/net48/SytaVan.Tests.dll --noresult --inprocess | tee /tmp/sytavan-tests.log
 rc=${PIPESTATUS[0]}
 set -e
 summary=$(grep -m1 "Test Count:" /tmp/sytavan-tests.log || true)

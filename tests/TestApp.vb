@@ -77,28 +77,32 @@ Public MustInherit Class ProgramTest
     ''' <summary>The failure of the last check run in a window opened by the program.</summary>
     Protected Shared ErroreInFinestra As Exception
 
-    ''' <summary>Runs azione on the next window of type T that opens (a modal one included), then closes it.</summary>
+    ''' <summary>Runs azione once on the next window of type T that opens (a modal one included), then
+    ''' closes it until it is gone: under Mono a Close is ignored while another modal window is the
+    ''' active one, as it still is when the check runs before the window manager activates this one.</summary>
     Protected Shared Sub QuandoAperta(Of T As Form)(ByVal azione As Action(Of T), Optional ByVal strNome As String = "")
+        Dim frm As Form = Nothing
+        Dim bFatto As Boolean = False
         Dim tmr As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms
-                                     If TypeOf f Is T AndAlso f.Visible AndAlso (strNome = "" OrElse f.Name = strNome) Then
-                                         tmr.Stop()
-                                         Dim frm As Form = f
-                                         ' Run from the message queue, not inside the timer's tick, so that the
-                                         ' windows the check opens get timers of their own.
-                                         frm.BeginInvoke(New MethodInvoker(Sub()
-                                                                               Try
-                                                                                   azione(CType(frm, T))
-                                                                               Catch ex As Exception
-                                                                                   ErroreInFinestra = ex
-                                                                               Finally
-                                                                                   If Not frm.IsDisposed AndAlso frm.Visible Then frm.Close()
-                                                                               End Try
-                                                                           End Sub))
-                                         Exit For
-                                     End If
-                                 Next
+                                 If bFatto Then
+                                     If frm.IsDisposed OrElse Not frm.Visible Then tmr.Dispose() Else frm.Close()
+                                     Return
+                                 End If
+                                 If frm IsNot Nothing Then Return
+                                 frm = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) TypeOf f Is T AndAlso f.Visible AndAlso (strNome = "" OrElse f.Name = strNome))
+                                 ' Run from the message queue, not inside the timer's tick, so that the
+                                 ' windows the check opens get timers of their own.
+                                 If frm IsNot Nothing Then frm.BeginInvoke(New MethodInvoker(Sub()
+                                                                                                Try
+                                                                                                    azione(CType(frm, T))
+                                                                                                Catch ex As Exception
+                                                                                                    ErroreInFinestra = ex
+                                                                                                Finally
+                                                                                                    bFatto = True
+                                                                                                    If Not frm.IsDisposed AndAlso frm.Visible Then frm.Close()
+                                                                                                End Try
+                                                                                            End Sub))
                              End Sub
         tmr.Start()
     End Sub
