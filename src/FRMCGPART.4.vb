@@ -140,9 +140,11 @@ Partial Public Class FRMCGPART
                 For Each rwKey As System.Data.DataRow In dsKey.Rows
                     ds.Clear()
                     If Not oClePart.GetRegRkAll("C", NTSCInt(rwKey("pn_conto")), oClePart.strWhere, oClePart.lIITTprinotx, DittaCorrente, ds) Then
+                        Me.Cursor = System.Windows.Forms.Cursors.Default
                         Exit Sub
                     End If
                     If Not oClePart.GetSaldoPrec(DittaCorrente, NTSCInt(rwKey("pn_conto")), nSalTmp, nSalCons) Then
+                        Me.Cursor = System.Windows.Forms.Cursors.Default
                         Exit Sub
                     Else
                         For Each rwPrinot As System.Data.DataRow In ds.Tables("PRINOT").Rows

@@ -81,6 +81,7 @@ Partial Public Class FRMCGPART
 
             If DittaCorrente = "" Then
                 Me.Close()
+                Exit Sub
             End If
 
             ' Company selection and the company-change toolbar are offered only when both modules
@@ -101,6 +102,7 @@ Partial Public Class FRMCGPART
             'Leggo sul database alcuni dati direttamente dalla ditta
             If Not oClePart.LeggiDatiDitta(DittaCorrente, New DataTable) Then
                 Me.Close()
+                Exit Sub
             End If
 
             'Titolo della maschera + Codice Ditta
@@ -220,9 +222,9 @@ Partial Public Class FRMCGPART
         edContoda.Text = "0"
 
         edContoa.Enabled = False
-        ' The end account is filled with as many 9s as the field's current text has characters, so
-        ' "12345678" becomes "99999999" and the range covers every account.
-        edContoa.Text = "".PadLeft(edContoa.Text.Length, "9"c)
+        ' The end account is filled with as many 9s as the field's length, so the range covers
+        ' every account.
+        edContoa.Text = "".PadLeft(edContoa.nMaxLen, "9"c)
 
         ckOmettiSaldiaZero.Enabled = False
         ckOmettiSaldiaZero.Checked = False

@@ -1377,7 +1377,7 @@ Partial Class FRMCGPART
         '
         'edValuta
         '
-        Me.edValuta.Cursor = System.Windows.Forms.Cursors.SizeNWSE
+        Me.edValuta.Cursor = System.Windows.Forms.Cursors.Default
         Me.edValuta.EditValue = "0"
         Me.edValuta.Location = New System.Drawing.Point(101, 26)
         Me.edValuta.Name = "edValuta"

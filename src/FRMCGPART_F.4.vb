@@ -204,10 +204,12 @@ Partial Public Class FRMCGPART_F
                     If oClePart.GetRegRkAll("C", NTSCInt(dr("pn_conto")), oClePart.strWhere, oClePart.lIITTprinotx, Me.DittaCorrente, ds) = False Then
                         ' Leaving here skips the grid, but the Finally block still disposes the
                         ' grid form and resets the temporary tables.
+                        Me.Cursor = Cursors.Default
                         Exit Sub
                     End If
                     ' Legge il saldo precedente e vi somma i movimenti
                     If oClePart.GetSaldoPrec(Me.DittaCorrente, NTSCInt(dr("pn_conto")), dSaldo, dAppo) = False Then
+                        Me.Cursor = Cursors.Default
                         Exit Sub
                     End If
                     For Each ri In ds.Tables("PRINOT").Rows
@@ -539,6 +541,7 @@ Partial Public Class FRMCGPART_F
 
             If DittaCorrente = "" Then
                 Me.Close()
+                Exit Sub
             End If
             '------------------------------------------------------
             ' Legge i dati della DITTA
@@ -546,6 +549,7 @@ Partial Public Class FRMCGPART_F
             Dim tbDitta As New DataTable
             If Not oClePart.LeggiDatiDitta(Me.DittaCorrente, tbDitta) Then
                 Me.Close()
+                Exit Sub
             End If
             Me.Text = oMenu.SetCaptionDitt(Me.DittaCorrente, Me.Text)
             '-------------------------------------

@@ -76,10 +76,9 @@ Partial Public Class FRMCGPART_F
                 Me.edContoda.Enabled = False
                 Me.edContoda.Text = "0"
                 Me.edContoa.Enabled = False
-                ' Fills the upper account bound with as many 9s as its current text has, so
-                ' "12345" becomes "99999" and the range covers every account of that length. Empty
-                ' text stays empty.
-                Me.edContoa.Text = "".PadLeft(edContoa.Text.Length, "9"c)
+                ' Fills the upper account bound with as many 9s as the field's length, so the
+                ' range covers every account.
+                Me.edContoa.Text = "".PadLeft(edContoa.nMaxLen, "9"c)
                 Me.ckOmettiSaldiaZero.Enabled = False
                 Me.ckOmettiSaldiaZero.Checked = False
                 Me.ckContiConSaldoPrec.Enabled = False

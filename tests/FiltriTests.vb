@@ -90,6 +90,7 @@ Public Class FiltriTests
         frm.cbEscomp.SelectedValue = "C"
         Assert.IsTrue(frm.ckConsesprec.Enabled)
         Assert.AreEqual("", frm.edDatregini.Text)
+        Digita(frm.edContoa, "1001")
         frm.cbTipoelab.SelectedValue = "D"
         Assert.IsFalse(frm.edContoda.Enabled)
         Assert.AreEqual("999999999", frm.edContoa.Text)
@@ -113,9 +114,11 @@ Public Class FiltriTests
         frm.cbTipostampa.SelectedValue = "C"
         frm.cbEscomp.SelectedValue = "A"
         Assert.IsTrue(frm.edEsaltro.Visible)
+        Digita(frm.edContoa, "1001")
         frm.cbTipoelab.SelectedValue = "D"
         Assert.IsFalse(frm.edContoda.Enabled)
         Assert.AreEqual("0", frm.edContoda.Text)
+        Assert.AreEqual("999999999", frm.edContoa.Text)
     End Sub
 
     <Test>
