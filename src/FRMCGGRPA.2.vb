@@ -1,16 +1,3 @@
-Imports SytaVan.CJClasses
-Imports SytaVan.CJReportUtils
-Imports SytaVan.CJGridUtils
-Imports SytaVan.CJEventUtils
-Imports SytaVan.CFGlobComm
-Imports SytaVan.CFDataUtils
-Imports SytaVan.CFStringUtils
-Imports SytaVan.CFFileUtils
-Imports SytaVan.BEConstant
-Imports SytaVan.BEApplication
-Imports SytaVan.BECG
-Imports SytaVan.BECG.COSTANTI_CG
-Imports SytaVan.FR
 Imports System.Data.SqlClient
 
 Partial Public Class FRMCGGRPA

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports SytaVan.CLN__STD
-Imports SytaVan.CLE__STD
 Imports System.Data.SqlClient
 
 

@@ -1,8 +1,3 @@
-Imports BNXXFILT.CLN__FILT
-Imports BNCGPART.CLN__CGPART
-Imports BECGPART.CLECGPART
-Imports BECZOO.CLECZOO
-Imports BECGPART.CLECGRGD
 Imports DevExpress.Utils
 Imports DevExpress.XtraGrid.Views.Base
 

@@ -1,7 +1,5 @@
 Imports SytaVan.CLN__STD
-Imports SytaVan.CLU__STR
 Imports System.Math
-Imports SytaVan.CLC__STR
 
 Partial Public Class FRMCGPART
 

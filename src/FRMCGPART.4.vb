@@ -1,15 +1,10 @@
 Imports System.Windows.Forms
 Imports SytaVan.CLN__STD
-Imports SytaVan.CLN__IO
 Imports SytaVan.CLE__APP
-Imports SytaVan.CLE__LOGIN
-Imports SytaVan.GLOBALS__5
 Imports SytaVan.CLE__CZOO
 Imports SytaVan.CLE__PATB
 Imports SytaVan.CLE__CLDP
-Imports SytaVan.CLE__COLM
 Imports SytaVan.CLE__EVNT
-Imports SytaVan.GLOBALS__3
 
 Partial Public Class FRMCGPART
     Inherits FRM__CHIL

@@ -1,6 +1,4 @@
 Imports SytaVan.CLN__STD
-Imports SytaVan.CLNUTIL
-Imports SytaVan.CLNTB
 
 Partial Public Class FRMCGPART    'CGPART00F
     Inherits SytaVan.FRM__CHIL

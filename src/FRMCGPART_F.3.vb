@@ -7,7 +7,6 @@ Imports System.Drawing.Color
 
 Imports Microsoft.VisualBasic
 Imports SytaVan.CLN__STD
-Imports SytaVan.CLN__SQL
 Imports System.Runtime.InteropServices
 
 

@@ -8,7 +8,6 @@ Imports SytaVan.CLN__STD
 Imports SytaVan.CLE__APP
 Imports SytaVan.CLE__MENU
 Imports SytaVan.CLE__CLDP
-Imports SytaVan.CLE__BASN
 Imports SytaVan.CLE__EVNT
 Imports SytaVan.CLE__CZOO
 Imports SytaVan.CLE__PATB

@@ -1,8 +1,5 @@
 Imports SytaVan.CLN__STD
 Imports System.Data.SqlClient
-Imports SytaVan.CLE__CLISTD
-Imports SytaVan.CLN__STR
-Imports SytaVan.CLN__CFG
 Imports SytaVan.CLE__CZOO
 
 Partial Public Class FRMCGPART_F
