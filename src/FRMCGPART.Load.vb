@@ -130,64 +130,64 @@ Partial Public Class FRMCGPART
             ' Glyph errors are swallowed so that a missing image file does not stop the rest of
             ' the control setup.
             Try
-                CType(Me.tlbStampa, NTSBarButtonItem).GlyphPath = oApp.ChildImageDir & "\print.gif"
-                CType(Me.tlbStampaVideo, NTSBarButtonItem).GlyphPath = oApp.ChildImageDir & "\prnscreen.gif"
-                CType(Me.tlbStampaGriglia, NTSBarButtonItem).GlyphPath = oApp.ChildImageDir & "\prngrid.gif"
-                CType(Me.tlbZoom, NTSBarButtonItem).GlyphPath = oApp.ChildImageDir & "\zoom.gif"
-                CType(Me.tlbStrumenti, NTSBarSubItem).GlyphPath = oApp.ChildImageDir & "\options.gif"
-                CType(Me.tlbGuida, NTSBarButtonItem).GlyphPath = oApp.ChildImageDir & "\help.gif"
-                CType(Me.tlbEsci, NTSBarButtonItem).GlyphPath = oApp.ChildImageDir & "\exit.gif"
+                Me.tlbStampa.GlyphPath = oApp.ChildImageDir & "\print.gif"
+                Me.tlbStampaVideo.GlyphPath = oApp.ChildImageDir & "\prnscreen.gif"
+                Me.tlbStampaGriglia.GlyphPath = oApp.ChildImageDir & "\prngrid.gif"
+                Me.tlbZoom.GlyphPath = oApp.ChildImageDir & "\zoom.gif"
+                Me.tlbStrumenti.GlyphPath = oApp.ChildImageDir & "\options.gif"
+                Me.tlbGuida.GlyphPath = oApp.ChildImageDir & "\help.gif"
+                Me.tlbEsci.GlyphPath = oApp.ChildImageDir & "\exit.gif"
             Catch ex As Exception
             End Try
-            CType(Me.tlbMain, NTSBar).NTSSetToolTip()
+            Me.tlbMain.NTSSetToolTip()
 
-            CType(Me.edDescr, NTSTextBoxStr).NTSSetParam(oMenu, oApp.Tr(Me, 128230022708733591, "Descrizione"), 0, True)
+            Me.edDescr.NTSSetParam(oMenu, oApp.Tr(Me, 128230022708733591, "Descrizione"), 0, True)
             ' Defaults to "0". It is only filled from call parameters when the year code is "A".
-            CType(Me.edEsaltro, NTSTextBoxNum).NTSSetParam(oMenu, oApp.Tr(Me, 128230022708889764, "Altro esercizio"), "0")
-            CType(Me.edContoda, NTSTextBoxNum).NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022709045937, "Da conto"), 3)
-            CType(Me.edContoa, NTSTextBoxNum).NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022709202110, "A conto"), 3)
-            CType(Me.edDatregini, NTSTextBoxData).NTSSetParam(oMenu, oApp.Tr(Me, 128230022709358283, "Dal giorno"), True)
-            CType(Me.edDatregfin, NTSTextBoxData).NTSSetParam(oMenu, oApp.Tr(Me, 128230022709514456, "Al giorno"), True)
-            CType(Me.optDittesel, NTSRadioButton).NTSSetParam(oMenu, oApp.Tr(Me, 128230022709670629, "Seleziona ditte"), "S")
-            CType(Me.optDittacorrente, NTSRadioButton).NTSSetParam(oMenu, oApp.Tr(Me, 128230022709826802, "Ditta corrente"), "N")
-            CType(Me.ckSaldo, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022709982975, "Calcola saldi progressivi"), "S", "N")
-            CType(Me.ckConsesprecNoDop, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022710139148, "Considera eserc. precedente per le ditte in NON doppio esercizio"), "S", "N")
-            CType(Me.ckConsesprec, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022710295321, "Considera eserc. precedente per le ditte in doppio esercizio"), "S", "N")
-            CType(Me.ckVisFullReg, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 130453046350865363, "Visualizza registrazione completa"), "S", "N")
-            CType(Me.edDataelab, NTSTextBoxData).NTSSetParam(oMenu, oApp.Tr(Me, 128230022710451494, "Data elaborazione"), False)
-            CType(Me.ckStampadataelab, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022710607667, "Stampa data elaborazione"), "S", "N")
-            CType(Me.ckStampaDate, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022710763840, "Stampa data di compentenza"), "S", "N")
-            CType(Me.ckDescrizioneContropartite, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022710920013, "Stampa descrizione contropartite"), "S", "N")
-            CType(Me.ckUlterioreDescrizione, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022711076186, "Stampa ulteriore descrizione"), "S", "N")
+            Me.edEsaltro.NTSSetParam(oMenu, oApp.Tr(Me, 128230022708889764, "Altro esercizio"), "0")
+            Me.edContoda.NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022709045937, "Da conto"), 3)
+            Me.edContoa.NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022709202110, "A conto"), 3)
+            Me.edDatregini.NTSSetParam(oMenu, oApp.Tr(Me, 128230022709358283, "Dal giorno"), True)
+            Me.edDatregfin.NTSSetParam(oMenu, oApp.Tr(Me, 128230022709514456, "Al giorno"), True)
+            Me.optDittesel.NTSSetParam(oMenu, oApp.Tr(Me, 128230022709670629, "Seleziona ditte"), "S")
+            Me.optDittacorrente.NTSSetParam(oMenu, oApp.Tr(Me, 128230022709826802, "Ditta corrente"), "N")
+            Me.ckSaldo.NTSSetParam(oMenu, oApp.Tr(Me, 128230022709982975, "Calcola saldi progressivi"), "S", "N")
+            Me.ckConsesprecNoDop.NTSSetParam(oMenu, oApp.Tr(Me, 128230022710139148, "Considera eserc. precedente per le ditte in NON doppio esercizio"), "S", "N")
+            Me.ckConsesprec.NTSSetParam(oMenu, oApp.Tr(Me, 128230022710295321, "Considera eserc. precedente per le ditte in doppio esercizio"), "S", "N")
+            Me.ckVisFullReg.NTSSetParam(oMenu, oApp.Tr(Me, 130453046350865363, "Visualizza registrazione completa"), "S", "N")
+            Me.edDataelab.NTSSetParam(oMenu, oApp.Tr(Me, 128230022710451494, "Data elaborazione"), False)
+            Me.ckStampadataelab.NTSSetParam(oMenu, oApp.Tr(Me, 128230022710607667, "Stampa data elaborazione"), "S", "N")
+            Me.ckStampaDate.NTSSetParam(oMenu, oApp.Tr(Me, 128230022710763840, "Stampa data di compentenza"), "S", "N")
+            Me.ckDescrizioneContropartite.NTSSetParam(oMenu, oApp.Tr(Me, 128230022710920013, "Stampa descrizione contropartite"), "S", "N")
+            Me.ckUlterioreDescrizione.NTSSetParam(oMenu, oApp.Tr(Me, 128230022711076186, "Stampa ulteriore descrizione"), "S", "N")
 
-            CType(Me.ckOmettiSaldiaZero, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022711232359, "Ometti conti con saldi uguali a zero"), "S", "N")
-            CType(Me.ckSoloMovValuta, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022711388532, "Considera solo i movimenti nella valuta indicata"), "S", "N")
-            CType(Me.ckAncheValGem, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022711544705, "Considera solo conti con valuta zero e valuta gemella"), "S", "N")
-            CType(Me.ckEscludiMovimentiNoLG, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 128230022711700878, "Escludi movimenti no L.G."), "S", "N")
+            Me.ckOmettiSaldiaZero.NTSSetParam(oMenu, oApp.Tr(Me, 128230022711232359, "Ometti conti con saldi uguali a zero"), "S", "N")
+            Me.ckSoloMovValuta.NTSSetParam(oMenu, oApp.Tr(Me, 128230022711388532, "Considera solo i movimenti nella valuta indicata"), "S", "N")
+            Me.ckAncheValGem.NTSSetParam(oMenu, oApp.Tr(Me, 128230022711544705, "Considera solo conti con valuta zero e valuta gemella"), "S", "N")
+            Me.ckEscludiMovimentiNoLG.NTSSetParam(oMenu, oApp.Tr(Me, 128230022711700878, "Escludi movimenti no L.G."), "S", "N")
 
-            CType(Me.edAnagena, NTSTextBoxNum).NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022711857051, "Da anagraf. generale"), 7)
-            CType(Me.edAnagenda, NTSTextBoxNum).NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022712013224, "A anagraf. generale"), 7)
+            Me.edAnagena.NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022711857051, "Da anagraf. generale"), 7)
+            Me.edAnagenda.NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022712013224, "A anagraf. generale"), 7)
             ' Accepts 0 to 9999.
-            CType(Me.edPuntoatt, NTSTextBoxNum).NTSSetParam(oMenu, oApp.Tr(Me, 128230022712169397, "Punto attività"), "0", 4, 0, 9999)
-            CType(Me.edAgente, NTSTextBoxNum).NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022712325570, "Agente"), 69)
-            CType(Me.edValuta, NTSTextBoxNum).NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022712481743, "Valuta"), 301)
+            Me.edPuntoatt.NTSSetParam(oMenu, oApp.Tr(Me, 128230022712169397, "Punto attività"), "0", 4, 0, 9999)
+            Me.edAgente.NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022712325570, "Agente"), 69)
+            Me.edValuta.NTSSetParamTabe(oMenu, oApp.Tr(Me, 128230022712481743, "Valuta"), 301)
 
             ' The four grouping options carry values "1" to "4". Code reading the selected option
             ' relies on these strings.
-            CType(Me.opPerDiConto, NTSRadioButton).NTSSetParam(oMenu, oApp.Tr(Me, 128230022712637916, "Per Ditta/conto"), "1")
-            CType(Me.opPerGrConto, NTSRadioButton).NTSSetParam(oMenu, oApp.Tr(Me, 128230022712794089, "Per Gruppo az./conto"), "2")
-            CType(Me.opPerDiAnag, NTSRadioButton).NTSSetParam(oMenu, oApp.Tr(Me, 128230022712950262, "Per Ditta/Cod.anagr.gen."), "3")
-            CType(Me.opPerGrAnag, NTSRadioButton).NTSSetParam(oMenu, oApp.Tr(Me, 128230022713106435, "Per Gruppo az./Cod.anagr.gen."), "4")
+            Me.opPerDiConto.NTSSetParam(oMenu, oApp.Tr(Me, 128230022712637916, "Per Ditta/conto"), "1")
+            Me.opPerGrConto.NTSSetParam(oMenu, oApp.Tr(Me, 128230022712794089, "Per Gruppo az./conto"), "2")
+            Me.opPerDiAnag.NTSSetParam(oMenu, oApp.Tr(Me, 128230022712950262, "Per Ditta/Cod.anagr.gen."), "3")
+            Me.opPerGrAnag.NTSSetParam(oMenu, oApp.Tr(Me, 128230022713106435, "Per Gruppo az./Cod.anagr.gen."), "4")
 
-            CType(Me.cbTipreg, NTSComboBox).NTSSetParam(oApp.Tr(Me, 128230022713262608, "Tipo registrazioni IVA"))
-            CType(Me.cbEscomp, NTSComboBox).NTSSetParam(oApp.Tr(Me, 128230022713418781, "Esercizio di competenza"))
-            CType(Me.cbTipoconto, NTSComboBox).NTSSetParam(oApp.Tr(Me, 128230022713574954, "Tipo conto"))
-            CType(Me.cbTipoelab, NTSComboBox).NTSSetParam(oApp.Tr(Me, 128230022713731127, "Tipo elaborazione"))
-            CType(Me.cbTipostampa, NTSComboBox).NTSSetParam(oApp.Tr(Me, 128230022713887300, "Tipo stampa"))
-            CType(Me.cbOrdinamento, NTSComboBox).NTSSetParam(oApp.Tr(Me, 128230022714043473, "Tipo ordinamento"))
+            Me.cbTipreg.NTSSetParam(oApp.Tr(Me, 128230022713262608, "Tipo registrazioni IVA"))
+            Me.cbEscomp.NTSSetParam(oApp.Tr(Me, 128230022713418781, "Esercizio di competenza"))
+            Me.cbTipoconto.NTSSetParam(oApp.Tr(Me, 128230022713574954, "Tipo conto"))
+            Me.cbTipoelab.NTSSetParam(oApp.Tr(Me, 128230022713731127, "Tipo elaborazione"))
+            Me.cbTipostampa.NTSSetParam(oApp.Tr(Me, 128230022713887300, "Tipo stampa"))
+            Me.cbOrdinamento.NTSSetParam(oApp.Tr(Me, 128230022714043473, "Tipo ordinamento"))
 
-            CType(Me.ckStampaFiltri, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 129282366497475011, "Stampa i filtri impostati in maschera in report"), "S", "N")
-            CType(Me.ckContiConSaldoPrec, NTSCheckBox).NTSSetParam(oMenu, oApp.Tr(Me, 129707691159229487, "Ometti conti con saldi uguali a zero"), "S", "N")
+            Me.ckStampaFiltri.NTSSetParam(oMenu, oApp.Tr(Me, 129282366497475011, "Stampa i filtri impostati in maschera in report"), "S", "N")
+            Me.ckContiConSaldoPrec.NTSSetParam(oMenu, oApp.Tr(Me, 129707691159229487, "Ometti conti con saldi uguali a zero"), "S", "N")
 
             'INIZIALIZZAZIONE DEL CONTROLLO DEI FILTRI AVANZATI.
             Me.ceFiltriExt.NTSSetParam(oMenu, oApp.Tr(Me, 130415887234173832, "Filtri Estesi"), "BSCGPART", New CLE__CLDP())
@@ -197,7 +197,7 @@ Partial Public Class FRMCGPART
             Me.ceFiltriExt.AggiungiTabella("TABCAUC")
             Me.ceFiltriExt.InizializzaFiltri()
 
-            CType(Me.edEsaltro, NTSTextBoxNum).NTSSetParamZoom("ZOOMTABESCO")
+            Me.edEsaltro.NTSSetParamZoom("ZOOMTABESCO")
 
             ' Only print type and fiscal year are marked as required.
             Me.cbTipostampa.NTSSetRichiesto()
@@ -216,9 +216,9 @@ Partial Public Class FRMCGPART
     Public Overridable Sub FRMCGPART_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strMessErr As String
         Try
-            CType(Me.tsPart, DevExpress.XtraTab.XtraTabControl).SelectedTabPageIndex = 0
+            Me.tsPart.SelectedTabPageIndex = 0
             ' The processing date defaults to today, in the current culture's short date format.
-            CType(Me.edDataelab, DevExpress.XtraEditors.TextEdit).Text = DateTime.Now.ToShortDateString
+            Me.edDataelab.Text = DateTime.Now.ToShortDateString
             ' These instance ids are released in FormClosing with the same table names. Keep the
             ' two lists in step.
             oClePart.lIITTstpart = oMenu.GetTblInstId("TTSTPART", False)
@@ -232,14 +232,14 @@ Partial Public Class FRMCGPART
             strVis_Note_Conto = oMenu.GetSettingBus("BSCGPART", "OPZIONI", ".", "Vis_Note_Conto", "N", " ", "N")
 
             'SETTAGGI DI PROGRAMMA-VARIABILI D'AMBIENTE
-            CType(Me.ckStampaFiltri, DevExpress.XtraEditors.CheckEdit).Checked = oMenu.GetSettingBus("BSCGPART", "RECENT", ".", "StampaFiltriInReport", "0", " ", "0")
-            CType(Me.ckVisFullReg, DevExpress.XtraEditors.CheckEdit).Checked = oMenu.GetSettingBus("BSCGPART", "RECENT", ".", "VisFullReg", "0", " ", "0")
-            CType(Me.tlbNoModal, DevExpress.XtraBars.BarCheckItem).Checked = oMenu.GetSettingBus("BSCGPART", "RECENT", ".", "ChildNoModal", "0", " ", "0")
+            Me.ckStampaFiltri.Checked = oMenu.GetSettingBus("BSCGPART", "RECENT", ".", "StampaFiltriInReport", "0", " ", "0")
+            Me.ckVisFullReg.Checked = oMenu.GetSettingBus("BSCGPART", "RECENT", ".", "VisFullReg", "0", " ", "0")
+            Me.tlbNoModal.Checked = oMenu.GetSettingBus("BSCGPART", "RECENT", ".", "ChildNoModal", "0", " ", "0")
 
             ' This must come after the RECENT value is read. When bAccorpa is set, it overrides
             ' the saved non-modal choice and locks the toggle.
             If oClePart.bAccorpa Then
-                CType(Me.tlbNoModal, DevExpress.XtraBars.BarCheckItem).Checked = False
+                Me.tlbNoModal.Checked = False
                 Me.tlbNoModal.Enabled = False
             End If
 
@@ -250,7 +250,7 @@ Partial Public Class FRMCGPART
 
             ' This runs after CaricaCombo, so the escomp default "C" becomp "T" whenever the form
             ' opens. ActivatedFirst can still replace it from call parameters.
-            CType(Me.ckConsesprec, DevExpress.XtraEditors.CheckEdit).Checked = True
+            Me.ckConsesprec.Checked = True
             Me.cbEscomp.SelectedValue = "T"
 
             ' Setta tutti i controlli compreso il tab principale
@@ -284,12 +284,12 @@ Partial Public Class FRMCGPART
                 If Mid(oCallParams.strParam, 1, 1) = "A" Then
                     ' Only chars 3-6 are read, so a value like "A 2023" puts 2023 into edEsaltro.
                     iAnno = NTSCInt(Mid(oCallParams.strParam, 3, 4))
-                    CType(Me.edEsaltro, DevExpress.XtraEditors.TextEdit).Text = iAnno.ToString
+                    Me.edEsaltro.Text = iAnno.ToString
                 End If
-                CType(Me.edDatregini, DevExpress.XtraEditors.TextEdit).Text = Trim(Mid(oCallParams.strParam, 39, 10))
-                CType(Me.edDatregfin, DevExpress.XtraEditors.TextEdit).Text = Trim(Mid(oCallParams.strParam, 50, 10))
-                CType(Me.edContoda, DevExpress.XtraEditors.TextEdit).Text = NTSCInt(Mid(oCallParams.strParam, 61, 9)).ToString
-                CType(Me.edContoa, DevExpress.XtraEditors.TextEdit).Text = NTSCInt(Mid(oCallParams.strParam, 71, 9)).ToString
+                Me.edDatregini.Text = Trim(Mid(oCallParams.strParam, 39, 10))
+                Me.edDatregfin.Text = Trim(Mid(oCallParams.strParam, 50, 10))
+                Me.edContoda.Text = NTSCInt(Mid(oCallParams.strParam, 61, 9)).ToString
+                Me.edContoa.Text = NTSCInt(Mid(oCallParams.strParam, 71, 9)).ToString
                 ' The character is converted to Boolean implicitly, so it must be numeric: "0"
                 ' gives False and any other digit gives True. A letter or a missing character
                 ' throws, and the Catch below then skips the grid print.
@@ -321,7 +321,7 @@ Partial Public Class FRMCGPART
 
             ' Checked is stored as "-1" and unchecked as "0". Load reads them back with default
             ' "0", and "-1" converts to True.
-            If CType(Me.tlbNoModal, DevExpress.XtraBars.BarCheckItem).Checked Then
+            If Me.tlbNoModal.Checked Then
                 oMenu.SaveSettingBus("BSCGPART", "RECENT", ".", "ChildNoModal", "-1", " ", "NS.", "...", "...")
             Else
                 oMenu.SaveSettingBus("BSCGPART", "RECENT", ".", "ChildNoModal", "0", " ", "NS.", "...", "...")

@@ -51,7 +51,7 @@ Partial Public Class FRMCGPART
       ' Empty entries from the comma list are skipped ("1, ,3" gives 1 and 3). Duplicates are kept
       ' and processed once each.
       If optDittacorrente.Checked Then
-        strDitte.Add(CType(DittaCorrente, String))
+        strDitte.Add(DittaCorrente)
       Else
         If strDitteDaElab = "" Then
           oApp.MsgBoxErr(oApp.Tr(Me, 128178342219840264, "Selezionare le ditte da elaborare o impostare l'elaborazione sulla ditta corrente"))

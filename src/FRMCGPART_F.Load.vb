@@ -204,7 +204,7 @@ Partial Public Class FRMCGPART_F
 
             ' The other-fiscal-year field opens the ZOOMTABESCO lookup. Its value only matters
             ' when cbEscomp is "A".
-            CType(edEsaltro, NTSTextBox).NTSSetParamZoom("ZOOMTABESCO")
+            edEsaltro.NTSSetParamZoom("ZOOMTABESCO")
 
             ' The print layout and the fiscal year must be filled in before printing.
             cbTipostampa.NTSSetRichiesto()
