@@ -370,7 +370,7 @@ Partial Public Class FRMCGPART_F
     Public Overridable Sub edConto_NTSZoomGest(ByVal sender As System.Object, ByRef e As NTSEventArgs) Handles edContoa.NTSZoomGest, edContoda.NTSZoomGest
         Dim zParams As New CLE__CZOO()
         Dim bOpen As Boolean = True
-        Dim cZ As New Control
+        Dim ctlVal As New Control
         Dim strTipo As String
         Dim tb As DataTable
         Try
@@ -391,21 +391,21 @@ Partial Public Class FRMCGPART_F
                 bOpen = False
             End If
 
-            cZ.Text = DirectCast(sender, NTSTextBoxNum).Text
+            ctlVal.Text = DirectCast(sender, NTSTextBoxNum).Text
             ' Any type other than C, F or S (for example "T") falls back to the customer zoom with
             ' code "0", without opening a record.
             If strTipo <> "C" And strTipo <> "F" And strTipo <> "S" Then
                 strTipo = "C"
-                cZ.Text = "0"
+                ctlVal.Text = "0"
                 bOpen = False
             End If
             Select Case strTipo
                 Case "C"
-                    NTSZOOM.OpenChildGest(cZ, "ZOOMANAGRAC", Me.DittaCorrente, bOpen, Nothing)
+                    NTSZOOM.OpenChildGest(ctlVal, "ZOOMANAGRAC", Me.DittaCorrente, bOpen, Nothing)
                 Case "F"
-                    NTSZOOM.OpenChildGest(cZ, "ZOOMANAGRAF", Me.DittaCorrente, bOpen, Nothing)
+                    NTSZOOM.OpenChildGest(ctlVal, "ZOOMANAGRAF", Me.DittaCorrente, bOpen, Nothing)
                 Case "S"
-                    NTSZOOM.OpenChildGest(cZ, "ZOOMANAGRAS", Me.DittaCorrente, bOpen, Nothing)
+                    NTSZOOM.OpenChildGest(ctlVal, "ZOOMANAGRAS", Me.DittaCorrente, bOpen, Nothing)
             End Select
 
             DirectCast(sender, NTSTextBoxNum).Focus()

@@ -47,83 +47,83 @@ Partial Public Class FRMCGPART_F
     End Sub
 
     Public Overridable Sub CaricaCombo()
-        Dim dtab1 As New DataTable
-        Dim dtab2 As New DataTable
-        Dim dtab3 As New DataTable
-        Dim dtab4 As New DataTable
-        Dim dtab5 As New DataTable
-        Dim dtab6 As New DataTable
+        Dim dttEscomp As New DataTable
+        Dim dttTipocon As New DataTable
+        Dim dttTipreg As New DataTable
+        Dim dttTipostampa As New DataTable
+        Dim dttTipoordinamento As New DataTable
+        Dim dttTipoelab As New DataTable
 
         Dim strTmp As String
         Try
             ' Each list binds its "cod" column as the value and "val" as the text shown. Code
             ' reads the one-letter codes, so they must not change when the labels are translated.
-            dtab1.Columns.Add("cod", Type.GetType("System.String"))
-            dtab1.Columns.Add("val", Type.GetType("System.String"))
+            dttEscomp.Columns.Add("cod", Type.GetType("System.String"))
+            dttEscomp.Columns.Add("val", Type.GetType("System.String"))
 
-            dtab1.Rows.Add(New Object() {"T", "Tutti"})
-            dtab1.Rows.Add(New Object() {"C", "Corrente"})
-            dtab1.Rows.Add(New Object() {"P", "Precedente"})
-            dtab1.Rows.Add(New Object() {"A", "Altro"})
-            dtab1.AcceptChanges()
-            cbEscomp.DataSource = dtab1
+            dttEscomp.Rows.Add(New Object() {"T", "Tutti"})
+            dttEscomp.Rows.Add(New Object() {"C", "Corrente"})
+            dttEscomp.Rows.Add(New Object() {"P", "Precedente"})
+            dttEscomp.Rows.Add(New Object() {"A", "Altro"})
+            dttEscomp.AcceptChanges()
+            cbEscomp.DataSource = dttEscomp
             cbEscomp.DisplayMember = "val"
             cbEscomp.ValueMember = "cod"
             ' Default is the current year. FRMCGPART_Load later changes it to "T".
             cbEscomp.SelectedValue = "C"
 
-            dtab2.Columns.Add("cod", Type.GetType("System.String"))
-            dtab2.Columns.Add("val", Type.GetType("System.String"))
-            dtab2.Rows.Add(New Object() {"T", "Tutti"})
-            dtab2.Rows.Add(New Object() {"C", "Clienti"})
-            dtab2.Rows.Add(New Object() {"F", "Fornitori"})
-            dtab2.Rows.Add(New Object() {"S", "Sottoconti"})
-            dtab2.AcceptChanges()
-            cbTipoconto.DataSource = dtab2
+            dttTipocon.Columns.Add("cod", Type.GetType("System.String"))
+            dttTipocon.Columns.Add("val", Type.GetType("System.String"))
+            dttTipocon.Rows.Add(New Object() {"T", "Tutti"})
+            dttTipocon.Rows.Add(New Object() {"C", "Clienti"})
+            dttTipocon.Rows.Add(New Object() {"F", "Fornitori"})
+            dttTipocon.Rows.Add(New Object() {"S", "Sottoconti"})
+            dttTipocon.AcceptChanges()
+            cbTipoconto.DataSource = dttTipocon
             cbTipoconto.DisplayMember = "val"
             cbTipoconto.ValueMember = "cod"
             cbTipoconto.SelectedValue = "T"
 
-            dtab3.Columns.Add("cod", Type.GetType("System.String"))
-            dtab3.Columns.Add("val", Type.GetType("System.String"))
-            dtab3.Rows.Add(New Object() {"N", "Normali"})
-            dtab3.Rows.Add(New Object() {"S", "Integrative"})
-            dtab3.Rows.Add(New Object() {"E", "Entrambe"})
-            dtab3.AcceptChanges()
-            cbTipreg.DataSource = dtab3
+            dttTipreg.Columns.Add("cod", Type.GetType("System.String"))
+            dttTipreg.Columns.Add("val", Type.GetType("System.String"))
+            dttTipreg.Rows.Add(New Object() {"N", "Normali"})
+            dttTipreg.Rows.Add(New Object() {"S", "Integrative"})
+            dttTipreg.Rows.Add(New Object() {"E", "Entrambe"})
+            dttTipreg.AcceptChanges()
+            cbTipreg.DataSource = dttTipreg
             cbTipreg.DisplayMember = "val"
             cbTipreg.ValueMember = "cod"
             cbTipreg.SelectedValue = "N"
 
-            dtab4.Columns.Add("cod", Type.GetType("System.String"))
-            dtab4.Columns.Add("val", Type.GetType("System.String"))
-            dtab4.Rows.Add(New Object() {"P", "A partite"})
-            dtab4.Rows.Add(New Object() {"A", "Solo partite aperte"})
-            dtab4.Rows.Add(New Object() {"C", "Cronologico"})
-            dtab4.AcceptChanges()
-            cbTipostampa.DataSource = dtab4
+            dttTipostampa.Columns.Add("cod", Type.GetType("System.String"))
+            dttTipostampa.Columns.Add("val", Type.GetType("System.String"))
+            dttTipostampa.Rows.Add(New Object() {"P", "A partite"})
+            dttTipostampa.Rows.Add(New Object() {"A", "Solo partite aperte"})
+            dttTipostampa.Rows.Add(New Object() {"C", "Cronologico"})
+            dttTipostampa.AcceptChanges()
+            cbTipostampa.DataSource = dttTipostampa
             cbTipostampa.DisplayMember = "val"
             cbTipostampa.ValueMember = "cod"
             ' Default layout is chronological, and accounts are sorted by code.
             cbTipostampa.SelectedValue = "C"
 
-            dtab5.Columns.Add("cod", Type.GetType("System.String"))
-            dtab5.Columns.Add("val", Type.GetType("System.String"))
-            dtab5.Rows.Add(New Object() {"A", "Alfabetico"})
-            dtab5.Rows.Add(New Object() {"C", "Codice conto"})
-            dtab5.AcceptChanges()
-            cbOrdinamento.DataSource = dtab5
+            dttTipoordinamento.Columns.Add("cod", Type.GetType("System.String"))
+            dttTipoordinamento.Columns.Add("val", Type.GetType("System.String"))
+            dttTipoordinamento.Rows.Add(New Object() {"A", "Alfabetico"})
+            dttTipoordinamento.Rows.Add(New Object() {"C", "Codice conto"})
+            dttTipoordinamento.AcceptChanges()
+            cbOrdinamento.DataSource = dttTipoordinamento
             cbOrdinamento.DisplayMember = "val"
             cbOrdinamento.ValueMember = "cod"
             cbOrdinamento.SelectedValue = "C"
 
-            dtab6.Columns.Add("cod", Type.GetType("System.String"))
-            dtab6.Columns.Add("val", Type.GetType("System.String"))
-            dtab6.Rows.Add(New Object() {"P", "Prova"})
-            dtab6.Rows.Add(New Object() {"D", "Definitiva"})
-            dtab6.Rows.Add(New Object() {"R", "Rielaborazione"})
-            dtab6.AcceptChanges()
-            cbTipoelab.DataSource = dtab6
+            dttTipoelab.Columns.Add("cod", Type.GetType("System.String"))
+            dttTipoelab.Columns.Add("val", Type.GetType("System.String"))
+            dttTipoelab.Rows.Add(New Object() {"P", "Prova"})
+            dttTipoelab.Rows.Add(New Object() {"D", "Definitiva"})
+            dttTipoelab.Rows.Add(New Object() {"R", "Rielaborazione"})
+            dttTipoelab.AcceptChanges()
+            cbTipoelab.DataSource = dttTipoelab
             cbTipoelab.DisplayMember = "val"
             cbTipoelab.ValueMember = "cod"
             ' Default run type is a trial ("P"), not a final run.
