@@ -4,10 +4,6 @@ Imports SytaVan.CLN__STD
 Partial Public Class FRMCGPART
     Inherits FRM__CHIL
 
-#Region " Dichiarazioni Variabili "
-
-#End Region
-
 
 #Region "TestPreElabora"
 

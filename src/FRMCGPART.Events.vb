@@ -9,10 +9,6 @@ Imports SytaVan.CLE__EVNT
 Partial Public Class FRMCGPART
     Inherits FRM__CHIL
 
-#Region " Codice generato dalla Procedura guidata Windows Form "
-
-#End Region
-
 #Region " Codice del programmatore "
 
     Public Overridable Sub tlbStampaGriglia_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbStampaGriglia.ItemClick

@@ -11,14 +11,6 @@ Imports DevExpress.XtraBars
 Partial Public Class FRMCGPART
     Inherits FRM__CHIL
 
-#Region " Fields "
-
-#End Region
-
-#Region " Windows Form Designer generated code "
-
-#End Region
-
 #Region " Methods "
 
   Public Overridable Sub edPuntoatt_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles edPuntoatt.Validated

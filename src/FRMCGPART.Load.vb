@@ -352,8 +352,5 @@ Partial Public Class FRMCGPART
         End Try
     End Sub
 
-#Region " Code not inside FRMDYNA "
-#End Region
-
 
 End Class

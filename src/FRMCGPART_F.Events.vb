@@ -16,10 +16,6 @@ Imports SytaVan.CLE__PATB
 Partial Public Class FRMCGPART_F
     Inherits FRM__CHIL
 
-#Region "Dichiarazioni"
-
-#End Region ' Dichiarazioni
-
 #Region "Events"
 
 #Region "ToolBar"

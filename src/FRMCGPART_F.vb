@@ -47,7 +47,7 @@ Partial Public Class FRMCGPART_F
     Public WithEvents ckConsesprec As NTSCheckBox
     Public WithEvents cbOrdinamento As NTSComboBox
 
-#Region "Private Const"
+#Region "Private fields"
 
     Private Moduli_P As Integer = 1
     Private ModuliExt_P As Integer = 1024
@@ -57,7 +57,7 @@ Partial Public Class FRMCGPART_F
     Private ModuliPtnExt_P As Integer = 0
 #End Region
 
-#Region "Public Const"
+#Region "Public fields"
     ''' <summary>
     ''' Both start as Nothing until assigned.
     ''' </summary>
